@@ -1,0 +1,98 @@
+Imports System.IO.Ports
+
+Partial Friend Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Private stateFlag As Boolean
+
+    Public Sub LoadSettingsIntoFields()
+
+        ' These devices run at a fixed rate, which replaces the saved one before the list is
+        ' filled. Other devices keep their saved rate.
+        If PublicStorage.Device = 5 Then PublicStorage.SampleRate = 200
+        If PublicStorage.Device = 6 Then PublicStorage.SampleRate = 200
+
+        If PublicStorage.Device = 11 Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = 15 Then PublicStorage.SampleRate = 1000
+
+        If PublicStorage.Device = 12 Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = 16 Then PublicStorage.SampleRate = 1000
+
+        If PublicStorage.Device = 7 Then PublicStorage.SampleRate = 200
+
+        If PublicStorage.Device = 13 Then PublicStorage.SampleRate = 1000
+
+        Try
+            Dim f As Integer
+            ' The formatted number must match the list text exactly, leading zeros included.
+            f = Me.ListBoxSampleRate.FindStringExact(NumberToStringLeadZero(PublicStorage.SampleRate))
+            ' Setting SelectedIndex to a different item raises SelectedIndexChanged, so loading
+            ' can run the cutoff check and save the settings. FindStringExact returns -1 when no
+            ' item matches, and setting that index clears the selection.
+            Me.ListBoxSampleRate.SelectedIndex = f
+            ' FindString matches by prefix and takes the first item that starts with the text,
+            ' unlike the exact match used for the sample rate.
+            f = Me.ListBoxVFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.velocityfiltercutoff))
+            Me.ListBoxVFilterCutoff.SelectedIndex = f
+            f = Me.ListBoxDFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.distancefiltercutoff))
+            Me.ListBoxDFilterCutoff.SelectedIndex = f
+            f = Me.ListBoxVForceFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.vforcefiltercutoff))
+            Me.ListBoxVForceFilterCutoff.SelectedIndex = f
+            f = Me.ListBoxAccFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.accelerationfiltercutoff))
+            Me.ListBoxAccFilterCutoff.SelectedIndex = f
+            f = Me.ListBoxHForceFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.hforcefiltercutoff))
+            Me.ListBoxHForceFilterCutoff.SelectedIndex = f
+            f = Me.ListBoxCOPFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.COPfiltercutoff))
+            Me.ListBoxCOPFilterCutoff.SelectedIndex = f
+            f = Me.ListBoxDistanceUnits.FindStringExact(PacerDeclaresselectedSampleRate.distanceunits)
+            Me.ListBoxDistanceUnits.SelectedIndex = f
+            f = Me.ListBoxSpeedUnits.FindStringExact(PacerDeclaresselectedSampleRate.speedunits)
+            Me.ListBoxSpeedUnits.SelectedIndex = f
+            f = Me.ListBoxForceUnits.FindStringExact(PacerDeclaresselectedSampleRate.forceunits)
+            Me.ListBoxForceUnits.SelectedIndex = f
+            f = Me.ListBoxWorkUnits.FindStringExact(PacerDeclaresselectedSampleRate.workunits)
+            Me.ListBoxWorkUnits.SelectedIndex = f
+            f = Me.ListBoxPowerUnits.FindStringExact(PacerDeclaresselectedSampleRate.powerunits)
+            Me.ListBoxPowerUnits.SelectedIndex = f
+            f = Me.ListBoxSplitTimeDistance.FindStringExact(PacerDeclaresselectedSampleRate.splitdistance)
+            Me.ListBoxSplitTimeDistance.SelectedIndex = f
+
+            Me.TextBoxDistanceCalibration.Text = PacerDeclaresselectedSampleRate.distancecalibration
+            Me.TextBoxHForceOffset.Text = PacerDeclaresselectedSampleRate.hforceoffset
+            Me.TextBoxVForceOffset.Text = PacerDeclaresselectedSampleRate.vforceoffset
+            Me.TextBoxHForceCalFactor.Text = PacerDeclaresselectedSampleRate.hforcecal
+            Me.TextBoxVForceCalFactor.Text = PacerDeclaresselectedSampleRate.vforcecal
+            Me.TextBoxCurve3Friction.Text = PacerDeclaresselectedSampleRate.friction
+            Me.TextBoxCurve3Inertia.Text = PacerDeclaresselectedSampleRate.totalinertia
+            Me.CheckBoxCountInStage.Checked = PacerDeclaresselectedSampleRate.countinstage
+            ' Any unit name other than "Newtons" selects pounds.
+            If PacerDeclaresselectedSampleRate.forceunits = "Newtons" Then
+                Me.RadioButtonNUnits.Checked = True
+            Else
+                Me.RadioButtonPoundsUnits.Checked = True
+            End If
+
+            ' A type other than 1 or 2 leaves both radio buttons as they were.
+            If PacerDeclaresselectedSampleRate.treadmilltype = 1 Then Me.RadioButtonForceTreadmill.Checked = True
+            If PacerDeclaresselectedSampleRate.treadmilltype = 2 Then Me.RadioButtoncurve3.Checked = True
+        Catch ex As Exception
+            ' Fields set before the failure keep their new values, and the rest are skipped.
+            MsgBox("Error loading settings into the forms." & vbCrLf & ex.ToString)
+        End Try
+
+    End Sub
+    Private Sub ListBoxSampleRate_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxSampleRate.SelectedIndexChanged
+        ' The chosen rate must be at least twice the velocity filter cutoff. For example, 200 Hz
+        ' gives 100, so a 120 Hz cutoff is refused. A cutoff of zero always passes. Only the
+        ' velocity cutoff is checked here.
+        If Val(Me.ListBoxSampleRate.SelectedItem) / 2 < PacerDeclaresselectedSampleRate.velocityfiltercutoff Then
+            MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
+            ' On refusal the list still shows the new rate, but the stored rate and the saved
+            ' settings keep the old one.
+            Exit Sub
+        End If
+        ' Each accepted rate is saved at once.
+        PublicStorage.SampleRate = CInt(Val(Me.ListBoxSampleRate.SelectedItem))
+        PacerFunctions.SaveSettings()
+    End Sub
+End Class
