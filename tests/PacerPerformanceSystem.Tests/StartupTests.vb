@@ -1,0 +1,15 @@
+Public Class StartupTests
+    <Fact>
+    Public Sub StartupReadsSettingsAndLoadsTheDefaultProgram()
+        OnUI(Sub()
+                 Dim main = StartProgram("[Options]" & vbCrLf & "splitdistance=20" & vbCrLf)
+                 Assert.Equal(20, CInt(splitdistance))
+                 Assert.Equal("20", CStr(main.ListBoxSplitTimeDistance.SelectedItem))
+                 Assert.Contains("Configuration file found", main.TextBoxStatus.Text)
+                 Assert.Equal(4, programstages)
+                 Assert.Equal("Walk", CStr(main.GridProgram(1, 0).Value).Trim())
+                 Assert.Equal(60.0!, Program(3).start)
+                 Assert.Contains("samplerate=", File.ReadAllText(Path.Combine(PublicDocs, "PPSConfig.ini")), StringComparison.OrdinalIgnoreCase)
+             End Sub)
+    End Sub
+End Class
