@@ -5,7 +5,7 @@ Imports System.Text
 Module Encryption
     ' Used For Level 1, Adjustable Key Variables
     Public Function GetLicenseInfo(ByVal snumber As String, ByVal sInputFilename As String, ByVal sKey As String) As String
-
+        If Dir(sInputFilename) = "" Then Return "Serial number not found"
         FileOpen(1, sInputFilename, OpenMode.Input)
 
         ' EOF is only tested after a read, so an empty file raises an error at LineInput instead
