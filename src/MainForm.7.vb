@@ -85,6 +85,8 @@ Partial Friend Class MainForm
         ' The chosen rate must be at least twice the velocity filter cutoff. For example, 200 Hz
         ' gives 100, so a 120 Hz cutoff is refused. A cutoff of zero always passes. Only the
         ' velocity cutoff is checked here.
+        ' A data file's rate missing from the list clears the selection: that is not a rate of 0.
+        If Me.ListBoxSampleRate.SelectedIndex < 0 Then Exit Sub
         If Val(Me.ListBoxSampleRate.SelectedItem) / 2 < PacerDeclaresselectedSampleRate.velocityfiltercutoff Then
             MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
             ' On refusal the list still shows the new rate, but the stored rate and the saved

@@ -561,7 +561,7 @@ Module PacerFunctions
             If (i = 1) Then y1 = ((smoothdat((i + 1)) - smoothdat(i - 1)) / (2 * interval))
             If (i = 0) Then y1 = ((smoothdat(i + 1) - smoothdat(i)) / interval)
             If (i = (SampleCount - 1)) Then y1 = ((smoothdat(i) - smoothdat(i - 1)) / interval)
-            velocity(i) = y1 * speedconv
+            velocity(i) = y1 / distanceconv * speedconv
         Next
 
         For i = (SampleCount - 10) To SampleCount Step 1
@@ -583,7 +583,7 @@ Module PacerFunctions
             ' Power uses the final velocity and hforce, which is why it comes last. velocity
             ' already carries speedconv, and hforce is divided by forceconv before powerconv is
             ' applied.
-            power(i) = (velocity(i) * (hforce(i) / forceconv)) * powerconv
+            power(i) = (velocity(i) / speedconv * (hforce(i) / forceconv)) * powerconv
         Next
 
         power(i) = power(i - 1)

@@ -1,0 +1,163 @@
+''' <summary>
+''' Issue 6: opening trial files, the unit factors, the Options cutoffs, the pacer made from a
+''' program and PlotSeries, through the started program.
+''' </summary>
+Public Class GraphUnitsTests
+
+    ''' <summary>Starts the program with no filters, 10 m splits and SI units.</summary>
+    Private Function Started() As MainForm
+        pacerloaded = False
+        Return StartProgram("[Data Analysis]" & vbCrLf & "velocityfiltercutoff=0" & vbCrLf & "[Options]" & vbCrLf & "splitdistance=10" & vbCrLf &
+                            "speedunits=meters/second" & vbCrLf & "treadmilltype=1" & vbCrLf)
+    End Function
+
+    ''' <summary>Opens a file the test writes through the program's Open (the dialog keeps the name given).</summary>
+    Private Function Open(ByVal main As MainForm, ByVal name As String, ByVal lines As IEnumerable(Of String)) As String
+        main.OpenFileDialog.FileName = Path.Combine(PublicDocs, name)
+        File.WriteAllLines(main.OpenFileDialog.FileName, lines)
+        Return main.OpenDataFile()
+    End Function
+
+    ''' <summary>6 s at 100 Hz at 5 m/s; the h-force steps up each second, the v-force pulses twice a second.</summary>
+    Private Shared Function Trial(ByVal version As Integer) As List(Of String)
+        Dim l As New List(Of String) From {"Pacer Performance System", "Version " & version & " datafile", "T1 Ann Lee 70"}
+        If version = 6 Then l.AddRange({"treadmilltype=Force3", "01/01/2024", "time distance velocity hforce work power vforce target heartrate vforce1 vforce2 vforce3 vforce4"})
+        If version = 1 Then l.Add("01/01/2024")
+        l.Add("seconds meters meters/second Newtons kjoules Watts Newtons meters/second bpm Newtons Newtons Newtons Newtons")
+        For i = 0 To 600
+            Dim vf = If(i Mod 50 < 25, 800, 0)
+            Dim row = String.Format(Globalization.CultureInfo.InvariantCulture, "{0:0.000} {1:0.000} 0 {2} 0 0 {3}", i / 100, i * 0.05, 100 + (i \ 100) * 10, vf)
+            If version = 6 Then row &= " 0 0" & String.Concat(Enumerable.Repeat(" " & vf \ 4, 4))
+            l.Add(row)
+        Next
+        Return l
+    End Function
+
+    <Fact>
+    Public Sub Version6TrialGivesVelocityPowerDistanceAndSplits()
+        OnUI(Sub()
+                 Dim main = Started()
+                 Assert.EndsWith("v6.dat", Open(main, "v6.dat", Trial(6)))
+                 Assert.Equal(601, SampleCount)
+                 Assert.Equal(100, SampleRate)
+                 Assert.InRange(velocity(300), 4.99!, 5.01!)
+                 Assert.Equal(130.0!, hforce(350))
+                 Assert.Equal(velocity(350) * 130, power(350), 1)
+                 Assert.InRange(totaldistance, 29.9!, 30.05!)
+                 Assert.Contains("time" & vbLf & "10" & vbTab & "2.00" & vbLf & "20" & vbTab & "4.00" & vbLf, main.RichTextBoxReport.Text.Replace(vbCr, ""))
+                 Assert.All(Messages, Sub(m) Assert.StartsWith("Open", m))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Version1OpensAndANonDataFileIsRefused()
+        OnUI(Sub()
+                 Dim main = Started()
+                 Assert.EndsWith("v1.dat", Open(main, "v1.dat", Trial(1)))
+                 Assert.Equal(601, SampleCount)
+                 Assert.InRange(velocity(300), 4.99!, 5.01!)
+
+                 Assert.Equal("", Open(main, "notes.dat", {"shopping list", "eggs"}))
+                 Assert.Contains("Selected file is not a data file", String.Join(vbLf, Messages))
+                 Assert.Equal(601, SampleCount)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SpeedUnitChangeConvertsTheShownSpeed()
+        OnUI(Sub()
+                 Dim main = Started()
+                 SampleRate = 100
+                 SampleCount = 500
+                 For i = 0 To 500
+                     distance(i) = i * 0.05!
+                 Next
+                 Assert.Equal(5.0!, AverageSpeed(), 3)
+
+                 main.ListBoxSpeedUnits.SelectedItem = "miles/hour"
+
+                 Assert.Equal(11.18!, AverageSpeed(), 2)
+                 Assert.Equal("miles/hour", main.LabelSpeedUnits.Text)
+                 Assert.Equal("miles/hour", GetFromINI("Options", "speedunits", "", configfile))
+
+                 ' Distances held in feet give the same speed, shown and differentiated, and power in watts.
+                 main.ListBoxDistanceUnits.SelectedItem = "feet"
+                 For i = 0 To 500
+                     distance(i) = i * 0.05! * 3.28084!
+                     hforce(i) = 100
+                 Next
+                 Differentiate()
+                 Assert.Equal(11.18!, AverageSpeed(), 2)
+                 Assert.Equal(11.18!, velocity(250), 2)
+                 Assert.Equal(500, power(250), 0)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CutoffAboveHalfTheSampleRateIsRefusedAndNotSaved()
+        OnUI(Sub()
+                 Dim main = Started()
+                 SampleRate = 60
+                 main.ListBoxAccFilterCutoff.SelectedItem = "40"
+                 Assert.Contains("Filter cutoff frequency must be less than half the sample rate", String.Join(vbLf, Messages))
+                 Assert.Equal(0.0!, accelerationfiltercutoff)
+                 Assert.Equal("0", GetFromINI("Data Analysis", "accelerationfiltercutoff", "", configfile))
+
+                 main.ListBoxAccFilterCutoff.SelectedItem = "20"
+                 Assert.Equal(20.0!, accelerationfiltercutoff)
+                 Assert.Equal("20", GetFromINI("Data Analysis", "accelerationfiltercutoff", "", configfile))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PacerFromATwoStageProgramIsAtTheRightDistanceAtTheStageChange()
+        OnUI(Sub()
+                 Dim main = Started()
+                 ' Two running stages; the last row's start ends the program, as ProgramStatus reads it.
+                 main.GridProgram(1, 0).Value = "jog" : main.GridProgram(1, 1).Value = "0" : main.GridProgram(1, 2).Value = "2"
+                 main.GridProgram(2, 0).Value = "run" : main.GridProgram(2, 1).Value = "5" : main.GridProgram(2, 2).Value = "4"
+                 main.GridProgram(3, 0).Value = "end" : main.GridProgram(3, 1).Value = "10" : main.GridProgram(3, 2).Value = "0"
+                 For row = 4 To 10
+                     main.GridProgram(row, 0).Value = ""
+                 Next
+
+                 main.CommitGridChanges()
+
+                 Assert.True(pacerloaded)
+                 Assert.Equal(101, pacersamples)
+                 Assert.Equal(5.0!, pacertimepoint(51))
+                 Assert.Equal(10.0!, pacerdistance(51), 3)
+                 Assert.Equal(4.0!, pacervelocity(51))
+                 Assert.Equal(30.0!, pacerdistance(101), 3)
+                 Assert.Equal(101, main.FastLinePacer.Count)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlotSeriesFillsOnlyTheTickedSeries()
+        OnUI(Sub()
+                 Dim main = Started()
+                 SampleRate = 100
+                 SampleCount = 200
+                 stepcount = 5
+                 For Each c As CheckBox In {main.CheckBoxPlotDistance, main.CheckBoxPlotAcceleration, main.CheckBoxPlotPower, main.CheckBoxPlotHForce, main.CheckBoxPlotVForce, main.CheckBoxPlotTarget, main.CheckBoxPlotHeartRate, main.CheckBoxPlotCOPAP, main.CheckBoxPlotCOPML, main.CheckBoxStepRate, main.CheckBoxContactTime, main.CheckBoxFlightTime}
+                     c.Checked = False
+                 Next
+                 main.CheckBoxPlotVelocity.Checked = True
+                 main.CheckBoxStepLength.Checked = True
+
+                 main.PlotSeries()
+
+                 Assert.Equal(200, main.FastLineVelocity.Count)
+                 Assert.Equal(0, main.FastLineDistance.Count)
+                 Assert.Contains("secs", main.TChartGraphs.Axes.Bottom.Title.Text)
+                 Assert.Equal(5, main.FastLineStrideLength.Count)
+                 Assert.Equal(0, main.FastLineStrideRate.Count)
+                 Assert.Contains("step count", main.TChartStride.Axes.Bottom.Title.Text)
+
+                 main.CheckBoxStepLength.Checked = False
+                 Assert.Equal(0, main.FastLineStrideLength.Count)
+                 Assert.Contains("secs", main.TChartStride.Axes.Bottom.Title.Text)
+             End Sub)
+    End Sub
+End Class
