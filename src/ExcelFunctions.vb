@@ -11,7 +11,7 @@ Module ExcelFunctions
         If MainForm.OpenFileDialogSquad.FileName <> "" Then
             SquadFileName = MainForm.OpenFileDialogSquad.FileName
 
-            OpenExcelSquadFile()
+            If OpenExcelSquadFile() Then
 
             ' Determine filename without worrying about a path
             If InStr(SquadFileName, "\") = 0 Then
@@ -22,6 +22,7 @@ Module ExcelFunctions
             LoadListBox()
             CloseExcelSquadFile()
             MainForm.LabelSquadFileName.Text = FileNameOnly(SquadFileName)
+            End If
         End If
 
 
@@ -65,12 +66,13 @@ Module ExcelFunctions
                 SquadFileName = ProgramDataDirectory + "\" + SquadFileName
             End If
             sdcommand = SquadFileName
-            Process.Start(sdcommand)
+            MainForm.OpenOnDesktop(sdcommand)
             MainForm.ButtonEditSquadFile.Text = "Refresh Squad List"
         Else
-            OpenExcelSquadFile()
+            If OpenExcelSquadFile() Then
             LoadListBox()
             CloseExcelSquadFile()
+            End If
             MainForm.ButtonEditSquadFile.Text = "Edit Squad File"
         End If
 
