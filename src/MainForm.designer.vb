@@ -1070,7 +1070,6 @@ Partial Class MainForm
         'RichTextBoxReport
         '
         Me.RichTextBoxReport.Dock = DockStyle.Fill
-        Me.RichTextBoxReport.Font = New Font("Courier New", 10.0!)
         Me.RichTextBoxReport.Location = New Point(0, 0)
         Me.RichTextBoxReport.Name = "RichTextBoxReport"
         Me.RichTextBoxReport.Size = New Size(1096, 685)

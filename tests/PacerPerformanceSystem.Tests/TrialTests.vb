@@ -58,6 +58,8 @@ Public Class TrialTests
                  Assert.True(HRData(n2) > 90)
                  Click(main.ButtonStartStop)
                  Assert.Equal("Start", main.ButtonStartStop.Text)
+                 main.TabControl.SelectedTab = main.TabPageReport
+                 Assert.StartsWith("Performance Report", main.RichTextBoxReport.Text)
                  Assert.False(datasaved)
                  ' Foot contacts load the plate well above the flight phases between them.
                  Dim v = vforce.Skip(1).Take(SampleCount).ToList()
