@@ -2229,7 +2229,6 @@ Partial Class MainForm
         Me.LabelCompany.AutoSize = True
         Me.LabelCompany.Location = New Point(10, 62)
         Me.LabelCompany.Name = "LabelCompany"
-        Me.LabelCompany.Text = "Privalia"
         '
         'Label26
         '
