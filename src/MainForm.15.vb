@@ -64,9 +64,10 @@ Partial Friend Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Turns the program's stages into a pacer, ten points a second: each stage runs at its speed
-    ''' from its start to the next stage's start, and the last stage's start ends the pacer, as
-    ''' ProgramStatus ends the program there. The distance is the running integral of the speed.
+    ''' Turns the program's stages into a pacer with a point per sample, as a pacer file has (the
+    ''' trial's sample n is the pacer's point n): each stage runs at its speed from its start to the
+    ''' next stage's start, and the last stage's start ends the pacer, as ProgramStatus ends the
+    ''' program there. The distance is the running integral of the speed.
     ''' </summary>
     Public Sub CreatePacerFromProgram()
         Dim n As Integer = 0
@@ -76,7 +77,7 @@ Partial Friend Class MainForm
         If programstages > 1 Then
             Do
                 n += 1
-                t = Math.Min(Program(1).start + (n - 1) / 10, Program(programstages).start)
+                t = Math.Min(Program(1).start + n / SampleRate, Program(programstages).start)
                 Do While s < programstages - 1 AndAlso t >= Program(s + 1).start
                     d += Program(s).speed * (Program(s + 1).start - Program(s).start)
                     s += 1

@@ -465,6 +465,7 @@ Partial Friend Class MainForm
         Else
             ButtonStartProgram.Text = "Run Program"
             LabelFlashMessage.Visible = False
+            If CheckBoxShowGameConsole.Checked Then My.Forms.Console.LabelConsoleInstruction.Visible = False
             programrunning = False
         End If
         StartStopTest()

@@ -31,6 +31,7 @@ Partial Friend Class MainForm
             End If
         Next
         ' Stages are stored 1-based, so Program(n) matches grid row n.
+        ClearProgramArray()
         For row = 1 To PacerDeclaresselectedSampleRate.programstages
             PacerDeclaresselectedSampleRate.Program(row).stage = CStr(GridProgram(row, 0).Value)
             PacerDeclaresselectedSampleRate.Program(row).start = CSng(GridProgram(row, 1).Value)

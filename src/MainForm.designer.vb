@@ -757,7 +757,7 @@ Partial Class MainForm
         Me.LabelPacerPosition.Font = New Font("Microsoft Sans Serif", 12.0!, FontStyle.Bold)
         Me.LabelPacerPosition.Location = New Point(130, 50)
         Me.LabelPacerPosition.Name = "LabelPacerPosition"
-        Me.LabelPacerPosition.Size = New Size(120, 24)
+        Me.LabelPacerPosition.Size = New Size(180, 24)
         Me.LabelPacerPosition.Text = "0.0"
         '
         'Label9

@@ -18,7 +18,7 @@ Namespace PacerPerformanceSystem
         Private ReadOnly pending As New StringBuilder()
         Private ReadOnly clock As New Stopwatch()
         Private streaming As Boolean, shortPackets As Boolean, rate As Integer, sent As Long
-        Private load As Double, brake As Double, tachoZero As Long
+        Private load As Double, brake As Double, tachoZero As Long, speed As Double, travelled As Double
 
         Private Function Model() As String
             Dim m = Environment.GetEnvironmentVariable("PPS_XPV_MODEL")
@@ -78,7 +78,12 @@ Namespace PacerPerformanceSystem
         End Sub
 
         Public Sub USB_Purge()
-            If streaming Then sent = Due()
+            If streaming Then
+                For n = sent + 1 To Due()
+                    Move()
+                Next
+                sent = Due()
+            End If
             pending.Clear()
         End Sub
 
@@ -95,7 +100,7 @@ Namespace PacerPerformanceSystem
                 ElseIf cmd = "VW" Then
                     pending.Append("XPV7 AWAKE," & vbCrLf)
                 ElseIf cmd = "TR" Then
-                    If streaming Then tachoZero = Pulses(sent / rate)
+                    If streaming Then tachoZero = Pulses()
                 ElseIf cmd.StartsWith("D2=") Then
                     brake = Val(cmd.Substring(3)) / 4095
                 ElseIf cmd = "U1" Or cmd = "U3" Then
@@ -105,6 +110,8 @@ Namespace PacerPerformanceSystem
                     If Not Double.TryParse(Environment.GetEnvironmentVariable("PPS_XPV_LOAD"), load) Then load = -1
                     sent = 0
                     tachoZero = 0
+                    speed = 0
+                    travelled = 0
                     clock.Restart()
                 ElseIf cmd = "U0" And streaming Then
                     SendDue()
@@ -130,23 +137,26 @@ Namespace PacerPerformanceSystem
         Private Sub SendDue()
             Dim last = Due()
             For n = sent + 1 To last
+                Move()
                 pending.Append(Packet(n / rate, n))
             Next
             sent = last
         End Sub
 
-        ' The runner starts from rest and levels off (time constant 1.5 s); the brake lowers the top
-        ' speed. Speed is Top * (1 - e), acceleration Top / 1.5 * e, with e = Exp(-t / 1.5).
+        ' The runner starts from rest and his speed closes on the top speed with a time constant of
+        ' 1.5 s, so a change of the brake, which lowers the top speed, slows him smoothly.
         Private Function Top() As Double
             Return If(load >= 0, 0, 6.5 * (1 - 0.3 * brake))
         End Function
 
-        Private Function Distance(ByVal t As Double) As Double
-            Return Top() * (t - 1.5 * (1 - Math.Exp(-t / 1.5)))
-        End Function
+        ' One sample on.
+        Private Sub Move()
+            speed += (Top() - speed) / 1.5 / rate
+            travelled += speed / rate
+        End Sub
 
-        Private Function Pulses(ByVal t As Double) As Long
-            Return CLng(Math.Floor(Distance(t) / MetresPerPulse))
+        Private Function Pulses() As Long
+            Return CLng(Math.Floor(travelled / MetresPerPulse))
         End Function
 
         Private Function Packet(ByVal t As Double, ByVal n As Long) As String
@@ -155,18 +165,19 @@ Namespace PacerPerformanceSystem
                 vertical = load * 9.80665
                 horizontal = vertical
             Else
-                ' Steps alternate left and right, each a half-sine contact then flight; the foot
-                ' lands at the front of the plate and the belt carries it back.
-                Dim e = Math.Exp(-t / 1.5), speed = Top() * (1 - e)
-                Dim phase = 2.2 * t + 0.2 * Distance(t), stepRate = 2.2 + 0.2 * speed
+                ' Steps alternate left and right, each a contact then flight; the foot lands at the
+                ' front of the plate and the belt carries it back. The load is a half-sine whose
+                ' last 5 % is cut off by the toe leaving, plus the heel strike: a sudden 300 N
+                ' that dies away in 15 ms. The program finds steps by these sharp edges.
+                Dim phase = 2.2 * t + 0.2 * travelled, stepRate = 2.2 + 0.2 * speed
                 Dim contact = (0.32 - 0.02 * speed) * stepRate, u = phase - Math.Floor(phase), shape As Double = 0
                 If u < contact Then
-                    shape = Math.Sin(Math.PI * u / contact)
-                    vertical = 75 * 9.80665 * Math.PI / (2 * contact) * shape
+                    shape = Math.Sin(0.95 * Math.PI * u / contact)
+                    vertical = 75 * 9.80665 * Math.PI / (2 * contact) * shape + 300 * Math.Exp(-u / stepRate / 0.015)
                     front = 0.5 - 0.9 * u / contact
                     right = If(CLng(Math.Floor(phase)) Mod 2 = 0, -0.5, 0.5)
                 End If
-                horizontal = (40 + 30 * Top() / 1.5 * e) * (0.6 + 0.8 * shape)
+                horizontal = (40 + 30 * (Top() - speed) / 1.5) * (0.6 + 0.8 * shape)
             End If
             Dim w(7) As Integer
             Dim share() As Double = {(1 - front) * (1 - right), (1 + front) * (1 - right), (1 + front) * (1 + right), (1 - front) * (1 + right)}
@@ -175,7 +186,7 @@ Namespace PacerPerformanceSystem
             Next
             w(4) = Counts(4, horizontal)
             Dim heart = CInt(95 + 60 * (1 - Math.Exp(-t / 20)))
-            w(5) = heart * 256 + CInt((Pulses(t) - tachoZero) And 255)
+            w(5) = heart * 256 + CInt((Pulses() - tachoZero) And 255)
             w(6) = &H5301                     ' heart code: receiver fitted, signal, code 1
             Dim text As New StringBuilder("#")
             If shortPackets Then

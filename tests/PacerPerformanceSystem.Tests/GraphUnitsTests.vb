@@ -124,12 +124,13 @@ Public Class GraphUnitsTests
                  main.CommitGridChanges()
 
                  Assert.True(pacerloaded)
-                 Assert.Equal(101, pacersamples)
-                 Assert.Equal(5.0!, pacertimepoint(51))
-                 Assert.Equal(10.0!, pacerdistance(51), 3)
-                 Assert.Equal(4.0!, pacervelocity(51))
-                 Assert.Equal(30.0!, pacerdistance(101), 3)
-                 Assert.Equal(101, main.FastLinePacer.Count)
+                 ' A point per sample (1000 Hz), as a pacer file has.
+                 Assert.Equal(10000, pacersamples)
+                 Assert.Equal(5.0!, pacertimepoint(5000))
+                 Assert.Equal(10.0!, pacerdistance(5000), 3)
+                 Assert.Equal(4.0!, pacervelocity(5000))
+                 Assert.Equal(30.0!, pacerdistance(10000), 3)
+                 Assert.Equal(10000, main.FastLinePacer.Count)
              End Sub)
     End Sub
 

@@ -179,6 +179,47 @@ Public Class TrialTests
     End Sub
 
     <Fact>
+    Public Sub RealTimeGaitCountsTheStepsOfEachFoot()
+        OnUI(Sub()
+                 Dim main = Connected()
+                 main.CheckBoxRealtimeGait.Checked = True
+                 Click(main.ButtonStartStop)
+                 Pump(3)
+                 Click(main.ButtonStartStop)
+                 Pump(0.3)
+                 Assert.True(leftsteps >= 3 And rightsteps >= 3, $"left {leftsteps} right {rightsteps}")
+                 Assert.InRange(leftsteps - rightsteps, -1, 1)
+                 Assert.Equal(CStr(rightsteps), Global.PacerPerformanceSystem.My.MyProject.Forms.RealTimeGait.LabelRightSteps.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ProgramRunsItsStagesWithItsPacerAndStopsAfterTheLast()
+        OnUI(Sub()
+                 Dim main = Connected()
+                 Dim stages = {"walk,0,2,10", "run,1.5,4,30", "end,3,0,0"}
+                 For row = 1 To 5
+                     Dim f = If(row <= 3, stages(row - 1), ",,,").Split(","c)
+                     For c = 0 To 3
+                         main.GridProgram(row, c).Value = f(c)
+                     Next
+                 Next
+                 main.CommitGridChanges()
+                 main.CheckBoxShowGameConsole.Checked = True
+                 Click(main.ButtonStartProgram)
+                 Assert.True(WaitFor(Function() main.LabelStage.Text = "Stage: run", 4), main.LabelStage.Text)
+                 Pump(0.3)
+                 ' The pacer has a point per sample, as the trial, so it lasts as long as the program.
+                 Assert.NotEqual("pacer finished", main.LabelPacerPosition.Text)
+                 Assert.Equal(main.LabelPacerDistance.Text, Global.PacerPerformanceSystem.My.MyProject.Forms.Console.LabelScore.Text.TrimStart("+"c))
+                 Assert.Equal(30D, main.NumericUpDownBrake.Value)
+                 Assert.True(WaitFor(Function() Not collectingdata, 4), "the program did not stop")
+                 Assert.Equal("Run Program", main.ButtonStartProgram.Text)
+                 Assert.InRange(timepoint(SampleCount), 3.0!, 3.6!)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub StartWithoutTheInterfaceLeavesTheTrialUnstarted()
         OnUI(Sub()
                  Dim main = Connected("detached")
