@@ -427,6 +427,7 @@ Partial Class MainForm
             licensefile = "PPSLicense.enc"
             webfolder = PPSPublicFolder & "\"
             checkversion = False
+            Try
 
             ' The current file is moved to an "Old" name first, so the download writes to a free
             ' path. The old copy is deleted only after DownloadFile returns without throwing.
@@ -443,6 +444,9 @@ Partial Class MainForm
             MsgBox("License data updated")
             ' Re-reads the licence state from the newly downloaded file.
             validlicense = CheckValidLicense()
+            Catch ex As Exception
+                MsgBox("License could not be checked." & vbCrLf & ex.Message)
+            End Try
         Else
             MsgBox("Internet connection required to check license")
         End If

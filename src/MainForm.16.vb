@@ -90,9 +90,9 @@ Partial Friend Class MainForm
 
     ''' <summary>
     ''' Hands an address to the desktop's opener. Mono's shell execute here never reaches
-    ''' xdg-open, so it is named.
+    ''' xdg-open, so it is named. A file path the code joined with "\" takes this host's "/".
     ''' </summary>
     Friend Sub OpenOnDesktop(ByVal address As String)
-        Process.Start("xdg-open", """" & address & """")
+        Process.Start("xdg-open", """" & address.Replace("\", "/") & """")
     End Sub
 End Class

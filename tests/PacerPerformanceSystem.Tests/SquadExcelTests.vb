@@ -101,4 +101,21 @@ Public Class SquadExcelTests
                  Assert.Matches("Error opening squad file: .*Broken\.xlsx", main.TextBoxStatus.Text)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub EditSquadFileHandsTheDesktopAPathThatExists()
+        OnUI(Sub()
+                 Dim main = StartProgram()
+                 LoadSquadAndPickBob(main)
+                 main.ButtonEditSquadFile.PerformClick()
+                 Assert.Equal("Refresh Squad List", main.ButtonEditSquadFile.Text)
+                 ' xdg-open's stand-in records the address it was given in $PUBLIC/opened.txt.
+                 Dim opened = Path.Combine(Environment.GetEnvironmentVariable("PUBLIC"), "opened.txt")
+                 Dim wait = Stopwatch.StartNew()
+                 Do Until File.Exists(opened) OrElse wait.ElapsedMilliseconds > 5000
+                     Threading.Thread.Sleep(50)
+                 Loop
+                 Assert.True(File.Exists(File.ReadAllLines(opened).Last()))
+             End Sub)
+    End Sub
 End Class
