@@ -13,3 +13,21 @@ Public Class StartupTests
              End Sub)
     End Sub
 End Class
+
+Public Class LicenceTests
+    <Fact>
+    Public Sub ACurve3InterfaceWithoutALicenceIsForDemonstrationOnly()
+        OnUI(Sub()
+                 Environment.SetEnvironmentVariable("PPS_XPV_MODEL", "curve3")
+                 Try
+                     WasConnected = False
+                     Dim main = StartProgram()
+                     Assert.True(WaitFor(Function() main.LabelMessage.Text = "Demonstration and analysis only", 10))
+                     Assert.False(XPV7Interface)
+                     Assert.Contains(Messages, Function(m) m.Contains("License code not found"))
+                 Finally
+                     Environment.SetEnvironmentVariable("PPS_XPV_MODEL", Nothing)
+                 End Try
+             End Sub)
+    End Sub
+End Class
