@@ -151,38 +151,34 @@ Partial Friend Class MainForm
     End Sub
 
     ' The cutoffs follow ListBoxDFilterCutoff_SelectedIndexChanged: no more than half the sample rate.
-    Private Sub ListBoxAccFilterCutoff_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxAccFilterCutoff.SelectedIndexChanged
-        If Val(ListBoxAccFilterCutoff.SelectedItem) * 2 > PublicStorage.SampleRate Then
+    Private Function CutoffAllowed(ByVal list As ListBox) As Boolean
+        If Val(list.SelectedItem) * 2 > PublicStorage.SampleRate Then
             MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
-            Exit Sub
+            Return False
         End If
+        Return True
+    End Function
+
+    Private Sub ListBoxAccFilterCutoff_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxAccFilterCutoff.SelectedIndexChanged
+        If Not CutoffAllowed(ListBoxAccFilterCutoff) Then Exit Sub
         accelerationfiltercutoff = Val(ListBoxAccFilterCutoff.SelectedItem)
         SaveSettings()
     End Sub
 
     Private Sub ListBoxCOPFilterCutoff_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxCOPFilterCutoff.SelectedIndexChanged
-        If Val(ListBoxCOPFilterCutoff.SelectedItem) * 2 > PublicStorage.SampleRate Then
-            MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
-            Exit Sub
-        End If
+        If Not CutoffAllowed(ListBoxCOPFilterCutoff) Then Exit Sub
         COPfiltercutoff = Val(ListBoxCOPFilterCutoff.SelectedItem)
         SaveSettings()
     End Sub
 
     Private Sub ListBoxHForceFilterCutoff_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxHForceFilterCutoff.SelectedIndexChanged
-        If Val(ListBoxHForceFilterCutoff.SelectedItem) * 2 > PublicStorage.SampleRate Then
-            MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
-            Exit Sub
-        End If
+        If Not CutoffAllowed(ListBoxHForceFilterCutoff) Then Exit Sub
         hforcefiltercutoff = Val(ListBoxHForceFilterCutoff.SelectedItem)
         SaveSettings()
     End Sub
 
     Private Sub ListBoxVForceFilterCutoff_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBoxVForceFilterCutoff.SelectedIndexChanged
-        If Val(ListBoxVForceFilterCutoff.SelectedItem) * 2 > PublicStorage.SampleRate Then
-            MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
-            Exit Sub
-        End If
+        If Not CutoffAllowed(ListBoxVForceFilterCutoff) Then Exit Sub
         vforcefiltercutoff = Val(ListBoxVForceFilterCutoff.SelectedItem)
         SaveSettings()
     End Sub
