@@ -47,7 +47,8 @@ Friend Module Harness
     ''' </summary>
     Public Function StartProgram(Optional ByVal iniLines As String = "") As MainForm
         Dim forms = Global.PacerPerformanceSystem.My.MyProject.Forms
-        If forms.MainForm IsNot Nothing Then forms.MainForm = Nothing
+        ' Disposes the window an earlier test left, if any (reading MainForm would make one).
+        forms.MainForm = Nothing
         Dim root = Path.Combine(Path.GetTempPath(), "pps-test-" & Guid.NewGuid().ToString("N"))
         PublicDocs = Path.Combine(root, "Documents", "Pacer Performance System")
         Dim shipped = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "PublicDocuments", "Pacer Performance System")
