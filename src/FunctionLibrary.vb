@@ -44,6 +44,8 @@ Module FunctionLibrary
         If SerialNumber = Nothing Then
             Exit Function
         End If
+        ' Only an interface that the licence refuses below puts the program in demonstration mode.
+        demo = False
 
         ' Only these device codes are checked. Any other device returns False without a message.
         If Device = 7 Or Device = 13 Or Device = 17 Then
@@ -68,6 +70,7 @@ Module FunctionLibrary
                     ReportStatus("License License expired " & Str(daystoexpiry) & " days" & vbCrLf & "Please contact www.vendor-support.example for support" & vbCrLf)
                     XPV7Interface = False
                     MainForm.LabelMessage.Text = "Demonstration and analysis only"
+                    demo = True
                     CheckValidLicense = False
                 End If
             Else
@@ -75,6 +78,7 @@ Module FunctionLibrary
                 ReportStatus("License not found for XPV7 Interface" + XPV7SerialNumber & vbCrLf & "Please contact www.vendor-support.example for support" & vbCrLf)
                 XPV7Interface = False
                 MainForm.LabelMessage.Text = "Demonstration and analysis only"
+                demo = True
                 CheckValidLicense = False
             End If
             Exit Function

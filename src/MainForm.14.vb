@@ -91,13 +91,18 @@ Partial Friend Class MainForm
             newrecoveryfile = True
             lastsamplecount = 1
             LoadRealtimeChart()
-            StartStreaming(True)
-            ' Only this text means the interface streams; StartStreaming has stopped the connection
-            ' timer, so it is started again.
-            If FlowStatus <> USBisOpen Then
-                USBConnectionTimer.Enabled = True
-                StatusMessage("Trial not started: the interface did not open (" & FlowStatus & ")")
-                Exit Sub
+            If demo Then
+                ' Demonstration mode replays the trial last opened (TimerUpdater_Tick), not the interface.
+                StartRun = timeGetTime()
+            Else
+                StartStreaming(True)
+                ' Only this text means the interface streams; StartStreaming has stopped the connection
+                ' timer, so it is started again.
+                If FlowStatus <> USBisOpen Then
+                    USBConnectionTimer.Enabled = True
+                    StatusMessage("Trial not started: the interface did not open (" & FlowStatus & ")")
+                    Exit Sub
+                End If
             End If
             collectingdata = True
             TimerUpdater.Enabled = True
@@ -106,24 +111,32 @@ Partial Friend Class MainForm
             If CheckBoxRealtimeGait.Checked Then RealTimeGait.Show()
             StartStopButtonLanguage("stop")
         Else
-            StopStreaming(False)
-            ' The samples StopStreaming read after the stop still belong to this trial.
-            XPV7ParseOnFly()
+            If Not demo Then
+                StopStreaming(False)
+                ' The samples StopStreaming read after the stop still belong to this trial.
+                XPV7ParseOnFly()
+            End If
             collectingdata = False
             TimerUpdater.Enabled = False
             TimerRecoverySave.Enabled = False
             StartStopButtonLanguage("start")
+            If demo Then
+                ' The replay leaves the opened trial's data, report and graphs as they are.
+                SampleCount = Samples
+                Exit Sub
+            End If
             Samples = SampleCount
-            Differentiate()
+            ' On the Curve 3 the h-force is rebuilt from the belt's acceleration, then the work.
+            If treadmilltype = curve3 Then CalculateCurve3Data() Else Differentiate()
             SmoothDataSets()
             graphstart = 0
             graphend = timepoint(SampleCount)
             GaitMeasures()
             GeneratePerformanceReport()
             PlotSeries()
-            If calmode <> 0 Then CalZero()
+            ' A zero or calibration run is not a trial of an athlete, so it is not marked unsaved.
+            If calmode <> 0 Then CalZero() Else datasaved = False
             WriteToExcel()
-            datasaved = False
         End If
     End Sub
 

@@ -55,7 +55,7 @@ Partial Friend Class MainForm
         SquadSearchStringChanged()
     End Sub
 
-    Private Sub TextBoxSearchString_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxSearchString.LostFocus
+    Private Sub TextBoxSearchString_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBoxSearchString.LostFocus, TextBoxSearchString.GotFocus
         SquadSearchGotFocus()
     End Sub
 

@@ -309,10 +309,8 @@ Partial Friend Class MainForm
 
             Next
 
-            PrintLine(1, Format(timepoint(i), "0.000"), Format(distanceraw(i), "0.000"), Format(velocity(i), "0.000"), Format(hforceraw(i), "0.0"), Format(work(i), "0.0"), Format(power(i), "0.0"), Format(vforceraw(i), "0.0"), Format(progvelocity(i), "0.00"), Format(HRData(i), "0"))
-
-
-            lastsamplecount = SampleCount
+            ' The next save starts at the first sample this one has not written.
+            lastsamplecount = SampleCount + 1
 
             FileClose(1)
 

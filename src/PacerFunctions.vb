@@ -556,7 +556,8 @@ Module PacerFunctions
         interval = 1 / SampleRate
 
         For i = 0 To (SampleCount - 1) Step 1
-            ' Velocity is a central difference over one sample on each side, scaled by speedconv.
+            ' Velocity is a central difference over one sample on each side, taken back to metres
+            ' (distanceconv) and then scaled by speedconv.
             If ((i >= 1) And (i <= (SampleCount - 3))) Then y1 = ((smoothdat((i + 1)) - smoothdat(i - 1)) / (2 * interval))
             If (i = 1) Then y1 = ((smoothdat((i + 1)) - smoothdat(i - 1)) / (2 * interval))
             If (i = 0) Then y1 = ((smoothdat(i + 1) - smoothdat(i)) / interval)
@@ -580,9 +581,9 @@ Module PacerFunctions
                 hforce(i) = acceleration(i) * totalinertia + friction
                 If hforce(i) = 0 Then hforce(i) = 0
             End If
-            ' Power uses the final velocity and hforce, which is why it comes last. velocity
-            ' already carries speedconv, and hforce is divided by forceconv before powerconv is
-            ' applied.
+            ' Power uses the final velocity and hforce, which is why it comes last. velocity is
+            ' divided by speedconv and hforce by forceconv, so the product is in watts before
+            ' powerconv is applied.
             power(i) = (velocity(i) / speedconv * (hforce(i) / forceconv)) * powerconv
         Next
 

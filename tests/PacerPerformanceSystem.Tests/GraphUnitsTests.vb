@@ -12,14 +12,14 @@ Public Class GraphUnitsTests
     End Function
 
     ''' <summary>Opens a file the test writes through the program's Open (the dialog keeps the name given).</summary>
-    Private Function Open(ByVal main As MainForm, ByVal name As String, ByVal lines As IEnumerable(Of String)) As String
+    Friend Shared Function Open(ByVal main As MainForm, ByVal name As String, ByVal lines As IEnumerable(Of String)) As String
         main.OpenFileDialog.FileName = Path.Combine(PublicDocs, name)
         File.WriteAllLines(main.OpenFileDialog.FileName, lines)
         Return main.OpenDataFile()
     End Function
 
     ''' <summary>6 s at 100 Hz at 5 m/s; the h-force steps up each second, the v-force pulses twice a second.</summary>
-    Private Shared Function Trial(ByVal version As Integer) As List(Of String)
+    Friend Shared Function Trial(ByVal version As Integer) As List(Of String)
         Dim l As New List(Of String) From {"Pacer Performance System", "Version " & version & " datafile", "T1 Ann Lee 70"}
         If version = 6 Then l.AddRange({"treadmilltype=Force3", "01/01/2024", "time distance velocity hforce work power vforce target heartrate vforce1 vforce2 vforce3 vforce4"})
         If version = 1 Then l.Add("01/01/2024")

@@ -49,6 +49,8 @@ Friend Module Harness
         Dim forms = Global.PacerPerformanceSystem.My.MyProject.Forms
         ' Disposes the window an earlier test left, if any (reading MainForm would make one).
         forms.MainForm = Nothing
+        ' Nor is a freshly started program in demonstration mode.
+        demo = False
         Dim root = Path.Combine(Path.GetTempPath(), "pps-test-" & Guid.NewGuid().ToString("N"))
         PublicDocs = Path.Combine(root, "Documents", "Pacer Performance System")
         Dim shipped = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "src", "PublicDocuments", "Pacer Performance System")

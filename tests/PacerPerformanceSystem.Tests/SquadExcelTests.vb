@@ -53,6 +53,21 @@ Public Class SquadExcelTests
     End Sub
 
     <Fact>
+    Public Sub ClickingIntoTheSearchBoxClearsItsPlaceholderForTheTypedText()
+        OnUI(Sub()
+                 Dim main = StartProgram()
+                 LoadSquadAndPickBob(main)
+                 Dim focus = Function(name As String, c As Control) GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+                 focus("OnLostFocus", main.ListBoxSquad)
+                 Assert.Equal("Enter search text", main.TextBoxSearchString.Text)
+                 focus("OnGotFocus", main.TextBoxSearchString)
+                 main.TextBoxSearchString.AppendText("lee")
+                 Assert.Equal(0, main.ListBoxSquad.SelectedIndex)
+                 Assert.Equal(1, CurrentAthlete)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub WithExcelOutputOnATrialIsARowOnBothSheets()
         OnUI(Sub()
                  Dim main = StartProgram()

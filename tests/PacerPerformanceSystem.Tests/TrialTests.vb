@@ -88,6 +88,8 @@ Public Class TrialTests
                  RunUntilStopped(main.ButtonZeroHForce, "0")
                  RunUntilStopped(main.ButtonZeroVForce, "0")
                  Assert.False(main.CheckBoxTimeEndPoint.Checked)
+                 ' Zero runs are not trials of an athlete: nothing is left unsaved.
+                 Assert.True(datasaved)
                  Assert.True(hforceoffset < -1000 And vforceoffset < -1000, $"offsets {hforceoffset} {vforceoffset}")
                  main.CheckBoxTimeEndPoint.Checked = True
                  main.TextTimeTarget.Text = "1.0"
@@ -175,6 +177,16 @@ Public Class TrialTests
                  Click(main.ButtonStartStop)
                  Dim lines = File.ReadAllLines(recovery)
                  Assert.Equal("Version 5 datafile", lines(1))
+                 Dim rows = lines.Length - 7
+                 Dim trialTime = timepoint.Take(rows + 1).ToArray(), trialHR = HRData.Take(rows + 1).ToArray()
+                 ' Open reads it back as a Version 5 file: each sample once, in order.
+                 main.OpenFileDialog.FileName = recovery
+                 Assert.Equal(recovery, main.OpenDataFile())
+                 Assert.Equal(rows, SampleCount)
+                 For i = 1 To rows
+                     Assert.Equal(trialTime(i), timepoint(i), 3)
+                     Assert.Equal(Math.Round(trialHR(i)), HRData(i))
+                 Next
              End Sub)
     End Sub
 
@@ -216,6 +228,44 @@ Public Class TrialTests
                  Assert.True(WaitFor(Function() Not collectingdata, 4), "the program did not stop")
                  Assert.Equal("Run Program", main.ButtonStartProgram.Text)
                  Assert.InRange(timepoint(SampleCount), 3.0!, 3.6!)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OnTheCurve3TheStopRebuildsTheWorkOfEachInterval()
+        OnUI(Sub()
+                 Dim main = Connected()
+                 main.RadioButtoncurve3.Checked = True
+                 main.CheckBoxTimeEndPoint.Checked = True
+                 main.TextTimeTarget.Text = "1.0"
+                 ' Unfiltered, the work stands as Calculatecurve3Work left it.
+                 distancefiltercutoff = 0
+                 hforcefiltercutoff = 0
+                 RunUntilStopped(main.ButtonStartStop, Nothing)
+                 Dim k = SampleCount \ 2
+                 Assert.Equal(Math.Abs(hforce(k)) * (distance(k - 1) - distance(k)), work(k), 3)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithoutALicenceStartReplaysTheOpenedTrialAndReadsNothingFromTheInterface()
+        OnUI(Sub()
+                 Dim main = Connected("curve3")
+                 Assert.True(WaitFor(Function() main.LabelMessage.Text = "Demonstration and analysis only", 10))
+                 GraphUnitsTests.Open(main, "v6.dat", GraphUnitsTests.Trial(6))
+                 Dim opened = {distance(301), velocity(301), hforce(350)}
+                 Dim replay = Stopwatch.StartNew()
+                 Click(main.ButtonStartStop)
+                 Assert.True(collectingdata)
+                 Pump(1)
+                 Assert.False(Run_Flag)
+                 Assert.True(main.FastLinePerson.Count > 0)
+                 ' The end of the file stops the replay, which took as long as the trial.
+                 Assert.True(WaitFor(Function() Not collectingdata, 8), "the replay did not stop")
+                 Assert.InRange(replay.Elapsed.TotalSeconds, 5.9, 8)
+                 Assert.Equal("Start", main.ButtonStartStop.Text)
+                 Assert.Equal(601, SampleCount)
+                 Assert.Equal(opened, {distance(301), velocity(301), hforce(350)})
              End Sub)
     End Sub
 
