@@ -9,6 +9,8 @@ docs="$PUBLIC/Documents/Pacer Performance System"
 if [ ! -e "$docs/PPSConfig.ini" ]; then
   mkdir -p "$docs"
   cp -r "$here/src/PublicDocuments/Pacer Performance System/." "$docs/"
+  # A full data folder path, as Windows' file dialogs give (Mono's give a relative folder's files relative names).
+  sed -i "/^\[Files and Folders\]/a datafolder=$docs/DataFolder" "$docs/PPSConfig.ini"
 fi
 mkdir -p "$docs/DataFolder"
 export MONO_IOMAP=all PATH="$here/stubs/desktop:$PATH"

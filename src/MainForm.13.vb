@@ -11,6 +11,8 @@ Partial Friend Class MainForm
         datasaved = True
         SetupProgramGrid()
         LoadSettingsIntoFields()
+        ' The squad search box shows its placeholder until it gets focus.
+        SquadListLostFocus()
         LabelSoftwareVersion.Text = "Version: " & VersionText
         LabelCopyright.Text = CopyrightText
         ChangeLanguage()

@@ -56,6 +56,7 @@ Public Class SquadExcelTests
     Public Sub ClickingIntoTheSearchBoxClearsItsPlaceholderForTheTypedText()
         OnUI(Sub()
                  Dim main = StartProgram()
+                 Assert.Equal("Enter search text", main.TextBoxSearchString.Text)
                  LoadSquadAndPickBob(main)
                  Dim focus = Function(name As String, c As Control) GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
                  focus("OnLostFocus", main.ListBoxSquad)
