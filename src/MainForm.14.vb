@@ -111,11 +111,6 @@ Partial Friend Class MainForm
             If CheckBoxRealtimeGait.Checked Then RealTimeGait.Show()
             StartStopButtonLanguage("stop")
         Else
-            If Not demo Then
-                StopStreaming(False)
-                ' The samples StopStreaming read after the stop still belong to this trial.
-                XPV7ParseOnFly()
-            End If
             collectingdata = False
             TimerUpdater.Enabled = False
             TimerRecoverySave.Enabled = False
@@ -125,6 +120,9 @@ Partial Friend Class MainForm
                 SampleCount = Samples
                 Exit Sub
             End If
+            StopStreaming(False)
+            ' The samples StopStreaming read after the stop still belong to this trial.
+            XPV7ParseOnFly()
             Samples = SampleCount
             ' On the Curve 3 the h-force is rebuilt from the belt's acceleration, then the work.
             If treadmilltype = curve3 Then CalculateCurve3Data() Else Differentiate()
