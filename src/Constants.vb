@@ -128,7 +128,7 @@ Module Constants
     ''' 1 upwards. 0 is kept for an undefined product.
     ''' </summary>
     Public Const Connected As Integer = -4
-    Public Const NoChannels As Integer = -5
+    Public Const NoChannels As Integer = -7
     Public Const Disconnection As Integer = -3
     Public Const NotInitialised As Integer = -2
     Public Const UnAuthorisedChange As Integer = -1

@@ -192,7 +192,9 @@ Module ExcelFunctions
         Exit Function
 dberror:
         ReportStatus(vbCrLf + "Error opening squad file: " + SquadFileName)
-        xlSquad = ""
+        ' An Excel started above is closed again; after a failed CreateObject there is none.
+        If xlSquad IsNot Nothing Then xlSquad.Quit()
+        xlSquad = Nothing
         On Error GoTo 0
         OpenExcelSquadFile = False
     End Function
@@ -232,6 +234,7 @@ dberror:
         x = CreateObject("Excel.Application") ' Create an Excel object.
 
         ReportExcelVersion = x.version ' add .version to read excel version instead of entire object
+        x.Quit()
         x = Nothing ' Release the object.
     End Function
 End Module

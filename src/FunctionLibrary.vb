@@ -126,7 +126,10 @@ Module FunctionLibrary
             bytes_needed -= in_count
         End While
 
-        Dim version As String = bytes.ToString
+        server_stream.Close()
+        response.Close()
+
+        Dim version As String = System.Text.Encoding.ASCII.GetString(bytes, 0, bytes_received)
     End Sub
 
 End Module

@@ -52,19 +52,23 @@ Public Class GraphActions
             Next
         End If
         If MainForm.TabPageGait.Visible Then
-            TextString = TextString + "step" + TabString
+            ' The stride chart shows either step measures against step numbers or the force
+            ' profiles against seconds (PlotSeries); only the shown kind is copied.
+            Dim stepaxis As Boolean = MainForm.TChartStride.Axes.Bottom.Title.Text.Contains("step count")
+            TextString = TextString + If(stepaxis, "step", "time") + TabString
             If MainForm.CheckBoxStepLength.Checked Then TextString = TextString + "steplength" + TabString
             If MainForm.CheckBoxStepRate.Checked Then TextString = TextString + "steprate" + TabString
             If MainForm.CheckBoxContactTime.Checked Then TextString = TextString + "contacttime" + TabString
             If MainForm.CheckBoxFlightTime.Checked Then TextString = TextString + "flighttime" + TabString
-            If MainForm.CheckBoxLeftVForce.Checked Then TextString = TextString + "leftvforce" + TabString
-            If MainForm.CheckBoxRightVForce.Checked Then TextString = TextString + "rightvforce" + TabString
-            If MainForm.CheckBoxLeftHForce.Checked Then TextString = TextString + "lefthforce" + TabString
-            If MainForm.CheckBoxRightHForce.Checked Then TextString = TextString + "righthforce" + TabString
+            If Not stepaxis And MainForm.CheckBoxLeftVForce.Checked Then TextString = TextString + "leftvforce" + TabString
+            If Not stepaxis And MainForm.CheckBoxRightVForce.Checked Then TextString = TextString + "rightvforce" + TabString
+            If Not stepaxis And MainForm.CheckBoxLeftHForce.Checked Then TextString = TextString + "lefthforce" + TabString
+            If Not stepaxis And MainForm.CheckBoxRightHForce.Checked Then TextString = TextString + "righthforce" + TabString
             TextString = TextString + vbNewLine
 
 
             ' Here the stride chart's bottom axis is read as step numbers, not seconds.
+            If stepaxis Then
             For i = CInt(MainForm.TChartStride.Axes.Bottom.Minimum) To CInt(MainForm.TChartStride.Axes.Bottom.Maximum)
 
                 TextString = TextString & Format(i, "0") + TabString
@@ -75,6 +79,7 @@ Public Class GraphActions
                 If MainForm.CheckBoxFlightTime.Checked Then TextString = TextString & Format(flighttime(i), "0.000") + TabString
                 TextString = TextString + vbNewLine
             Next
+            Else
 
             For i = CInt(MainForm.TChartStride.Axes.Bottom.Minimum * SampleRate) To CInt(MainForm.TChartStride.Axes.Bottom.Maximum * SampleRate)
 
@@ -86,6 +91,7 @@ Public Class GraphActions
                 If MainForm.CheckBoxRightHForce.Checked Then TextString = TextString & Format(righthforce(i), "0.000") + TabString
                 TextString = TextString + vbNewLine
             Next
+            End If
         End If
 
         Clipboard.SetText(TextString)

@@ -25,6 +25,7 @@ Partial Friend Class MainForm
         ' only those.
         Dim velprofile(10) As Single
         Dim splitinterval As Integer = 1
+        Dim firstsplit As Integer = 1
         Dim tmpdistance, tmptime As Single
         Dim tmpcount As Integer
         ' This axis-based value is overwritten further down by graphend minus graphstart, so only
@@ -60,6 +61,10 @@ Partial Friend Class MainForm
                 If distancefound = False Then
                     distancestart = PacerDeclaresselectedSampleRate.distance(count) 'get the start distance traversed at the start time
                     distancefound = True
+                    ' The split marks passed before the span are skipped: the first one looked for
+                    ' is the first beyond the start distance.
+                    If PacerDeclaresselectedSampleRate.splitdistance > 0 Then splitinterval = Int(distancestart / PacerDeclaresselectedSampleRate.splitdistance) + 1
+                    firstsplit = splitinterval
                 End If
                 ' The end distance comes from an in-span sample whose next sample lies at or
                 ' beyond graphend.
@@ -300,7 +305,7 @@ Partial Friend Class MainForm
         Report &= "SYMMETRY INDEX = " & Format(symmetryindex, "0.000") & vbCrLf
 
         count = 1
-        splitinterval = 1
+        splitinterval = firstsplit
         Report &= vbCrLf & "Split Times" & vbCrLf & "dist" & vbTab & "time" & vbCrLf
         While splitinterval <= splitcount
             Report &= Format(splitinterval * PacerDeclaresselectedSampleRate.splitdistance, "0") & vbTab & Format(splittimes(splitinterval), "0.00") & vbCrLf
@@ -360,11 +365,11 @@ Partial Friend Class MainForm
 
     'set the distance filter cutoff frequency
     Private Sub ListBoxDFilterCutoff_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListBoxDFilterCutoff.SelectedIndexChanged
-        ' The cutoff must not exceed half the sample rate; for example, at 100 Hz a cutoff of up
-        ' to 50 Hz is accepted. Val gives 0 for an item with no leading number, and 0 always
+        ' The cutoff must be less than half the sample rate; for example, at 100 Hz a cutoff of up
+        ' to 49 Hz is accepted. Val gives 0 for an item with no leading number, and 0 always
         ' passes this check. A rejected choice keeps the previous cutoff and does not save
         ' settings, even though the list still shows the rejected item.
-        If Val(ListBoxDFilterCutoff.SelectedItem) * 2 > PublicStorage.SampleRate Then
+        If Val(ListBoxDFilterCutoff.SelectedItem) * 2 >= PublicStorage.SampleRate Then
             MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
             Exit Sub
         End If
@@ -375,9 +380,9 @@ Partial Friend Class MainForm
 
     'set the velocity filter cutoff frequency
     Private Sub ListBoxVFilterCutoff_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListBoxVFilterCutoff.SelectedIndexChanged
-        ' The same rule applies as for the distance cutoff: no more than half the sample rate,
+        ' The same rule applies as for the distance cutoff: less than half the sample rate,
         ' with 0 always accepted. A rejected choice leaves velocityfiltercutoff unchanged.
-        If Val(ListBoxVFilterCutoff.SelectedItem) * 2 > PublicStorage.SampleRate Then
+        If Val(ListBoxVFilterCutoff.SelectedItem) * 2 >= PublicStorage.SampleRate Then
             MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
             Exit Sub
         End If

@@ -216,7 +216,7 @@ Partial Friend Class MainForm
             CellName = "B" & cellrow
             excelobj.Sheets(1).Range(CellName).value = Athlete(CurrentAthlete).PlayerID
             CellName = "C" & cellrow
-            excelobj.Sheets(1).Range(CellName).value = Athlete(CurrentAthlete).Firstname & Athlete(CurrentAthlete).Surname
+            excelobj.Sheets(1).Range(CellName).value = Athlete(CurrentAthlete).Firstname & " " & Athlete(CurrentAthlete).Surname
             CellName = "D" & cellrow
             excelobj.Sheets(1).Range(CellName).value = Format(Athlete(CurrentAthlete).Bodymass, "0.00")
         End If
@@ -260,7 +260,7 @@ Partial Friend Class MainForm
             CellName = "B" & cellrow
             excelobj.Sheets(2).Range(CellName).value = Athlete(CurrentAthlete).PlayerID
             CellName = "C" & cellrow
-            excelobj.Sheets(2).Range(CellName).value = Athlete(CurrentAthlete).Firstname & Athlete(CurrentAthlete).Surname
+            excelobj.Sheets(2).Range(CellName).value = Athlete(CurrentAthlete).Firstname & " " & Athlete(CurrentAthlete).Surname
             CellName = "D" & cellrow
             excelobj.Sheets(2).Range(CellName).value = Format(Athlete(CurrentAthlete).Bodymass, "0.00")
         End If

@@ -26,7 +26,7 @@ Module PacerDeclaresselectedSampleRate
     ''' <summary>
     ''' Declared with the ANSI entry point, so command strings are passed as single-byte text.
     ''' </summary>
-    Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, ByVal uReturnLength As Long, ByVal hwndCallback As Long) As Long
+    Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, ByVal uReturnLength As Integer, ByVal hwndCallback As IntPtr) As Integer
     Public language As String = "English"
 
     ''' <summary>
@@ -73,11 +73,8 @@ Module PacerDeclaresselectedSampleRate
     Public platewidth As Single = 0.3873
     Public vforcethreshold As Single = 40
 
-    ''' <summary>
-    ''' These two use upper bound 1000000 rather than samplemax, so they hold 1,000,001 elements.
-    ''' </summary>
-    Public HRData(1000000) As Single
-    Public progvelocity(1000000) As Single
+    Public HRData(1200000) As Single
+    Public progvelocity(1200000) As Single
     Public pacertimepoint(1200000) As Single
     Public pacerdistance(1200000) As Single
     Public pacervelocity(1200000) As Single
@@ -354,7 +351,7 @@ Partial Class MainForm
 
             SaveFileDialog.InitialDirectory = datafolder
             SaveFileDialog.Filter = "Trial files (*.txt)|*.txt|All files (*.*)|*.*"
-            SaveFileDialog.ShowDialog()
+            If SaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
             outfile = SaveFileDialog.FileName
             Cursor.Current = Cursors.WaitCursor
             ' Fixed file number 1. The Catch block closes the same number so a failed export does
@@ -392,7 +389,7 @@ Partial Class MainForm
         Try
             SaveFileDialog.InitialDirectory = datafolder
             SaveFileDialog.Filter = "Trial files (*.txt)|*.txt|All files (*.*)|*.*"
-            SaveFileDialog.ShowDialog()
+            If SaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
             outfile = SaveFileDialog.FileName
             Cursor.Current = Cursors.WaitCursor
             FileOpen(1, outfile, OpenMode.Output)
@@ -514,10 +511,10 @@ Partial Class MainForm
         Dim SGaitvalues As String
         SGaitvalues = ""
         If TChartStride.Axes.Bottom.Title.Text.Contains("secs") Then
-            ' In time mode the axis value is seconds, scaled to a sample index as in the main
-            ' chart.
+            ' In time mode the axis value is seconds, scaled to a sample index into the force
+            ' profiles, which hold 10001 samples of one contact.
             pos = TChartStride.Axes.Bottom.CalcPosPoint(e.X) * SampleRate
-            If pos < 0 Or pos > SampleCount - 1 Then Exit Sub
+            If pos < 0 Or pos > SampleCount - 1 Or pos > UBound(leftvforce) Then Exit Sub
             SGaitvalues = "time = " & Format(TChartStride.Axes.Bottom.CalcPosPoint(e.X), "0.000") & vbCrLf
             If (CheckBoxLeftVForce.Checked = True) Then
                 SGaitvalues &= "LeftVForce = " & Format(leftvforce(pos), "0") & vbCrLf

@@ -34,7 +34,8 @@ Partial Friend Class MainForm
 
     Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If ButtonStartStop.Text = "Stop" Then StartStopTest()
-        CheckIfSaved()
+        ' Cancel on the unsaved prompt keeps the program open.
+        e.Cancel = Not CheckIfSaved()
     End Sub
 
     Private Sub MainForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed

@@ -79,7 +79,7 @@ Partial Friend Class MainForm
     ''' </summary>
     Sub StartStopTest()
         If Not collectingdata Then
-            CheckIfSaved()
+            If Not CheckIfSaved() Then Exit Sub
             ' The same reset as a start point in TimerUpdater_Tick.
             SampleCount = 0
             ReadUpdate = 0

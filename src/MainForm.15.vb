@@ -18,8 +18,7 @@ Partial Friend Class MainForm
             lines(s).Clear()
             lines(s).Active = boxes(s).Checked
             If boxes(s).Checked Then
-                ' HRData and progvelocity are shorter than the other arrays.
-                For i = 1 To Math.Min(SampleCount, UBound(data(s)))
+                For i = 1 To SampleCount
                     lines(s).Add(timepoint(i), data(s)(i))
                 Next
             End If
@@ -150,9 +149,9 @@ Partial Friend Class MainForm
         SaveSettings()
     End Sub
 
-    ' The cutoffs follow ListBoxDFilterCutoff_SelectedIndexChanged: no more than half the sample rate.
+    ' The cutoffs follow ListBoxDFilterCutoff_SelectedIndexChanged: less than half the sample rate.
     Private Function CutoffAllowed(ByVal list As ListBox) As Boolean
-        If Val(list.SelectedItem) * 2 > PublicStorage.SampleRate Then
+        If Val(list.SelectedItem) * 2 >= PublicStorage.SampleRate Then
             MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
             Return False
         End If

@@ -420,10 +420,10 @@ Partial Friend Class MainForm
 
 
     ''' <summary>
-    ''' Only a No-Cancel-Yes prompt is shown, and only when data is unsaved and calmode is 0. No and
-    ''' Cancel both return without action, so the caller carries on the same way after either.
+    ''' Only a No-Cancel-Yes prompt is shown, and only when data is unsaved and calmode is 0. No
+    ''' returns without action; Cancel returns False, and the caller then does not go on.
     ''' </summary>
-    Sub CheckIfSaved()
+    Function CheckIfSaved() As Boolean
         'Check if the data has been saved before doing something like making a new test. 
 
         'tes if the data has been saved
@@ -439,12 +439,14 @@ Partial Friend Class MainForm
                 Case MsgBoxResult.No
 
                 Case MsgBoxResult.Cancel
+                    Return False
 
             End Select
 
 
         End If
+        Return True
 
-    End Sub
+    End Function
 
 End Class

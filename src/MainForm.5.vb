@@ -8,8 +8,9 @@ Partial Friend Class MainForm
 	
 	
     ''' <summary>
-    ''' Writes the current trial as a Version 6 file. An empty filename asks the user for a path;
-    ''' any other name is taken as a recovery file, which leaves the trial marked as unsaved.
+    ''' Writes the current trial as a Version 6 file. An empty filename asks the user for a path
+    ''' (Cancel saves nothing); any other name is taken as a recovery file, which leaves the trial
+    ''' marked as unsaved.
     ''' </summary>
     Public Sub SaveData(ByVal filename As String)
 
@@ -21,7 +22,7 @@ Partial Friend Class MainForm
             If filename = "" Then
                 SaveFileDialog.InitialDirectory = datafolder
                 SaveFileDialog.Filter = "Trial files (*.dat)|*.dat|All files (*.*)|*.*"
-                SaveFileDialog.ShowDialog()
+                If SaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
                 filename = SaveFileDialog.FileName
                 datafolder = SaveFileDialog.InitialDirectory
                 LabelMessage.Text = "Saving data..."
@@ -95,7 +96,7 @@ Partial Friend Class MainForm
         Try
             OpenFileDialog.InitialDirectory = datafolder
             OpenFileDialog.Filter = "Trial files (*.dat)|*.dat|All files (*.*)|*.*"
-            OpenFileDialog.ShowDialog()
+            If OpenFileDialog.ShowDialog() <> DialogResult.OK Then Return ""
             filename = OpenFileDialog.FileName
             datafolder = OpenFileDialog.InitialDirectory
 
@@ -279,6 +280,17 @@ Partial Friend Class MainForm
             SampleCount = pointer - 1
             Samples = SampleCount
             FileClose(1)
+            ' Versions 1 to 5 hold no raw columns: the values read are the raw data that a save
+            ' writes.
+            If InStr(pointer2, "Version 6 datafile") = 0 Then
+                Array.Copy(distance, distanceraw, SampleCount + 1)
+                Array.Copy(hforce, hforceraw, SampleCount + 1)
+                Array.Copy(vforce, vforceraw, SampleCount + 1)
+                Array.Copy(vforce1, vforce1raw, SampleCount + 1)
+                Array.Copy(vforce2, vforce2raw, SampleCount + 1)
+                Array.Copy(vforce3, vforce3raw, SampleCount + 1)
+                Array.Copy(vforce4, vforce4raw, SampleCount + 1)
+            End If
             ' The rate comes from the first two time points, so it needs at least two samples and
             ' assumes even spacing. For example, times 0.000 and 0.010 give 1 / 0.010 = 100 Hz.
             SampleRate = 1 / (timepoint(2) - timepoint(1))

@@ -164,6 +164,11 @@ Partial Class MainForm
                         Loop Until EOF(1)
                     End If
                     FileClose(1)
+                    ' A marker with no version read above leaves eline at 0: no pacer is loaded.
+                    If eline = 0 Then
+                        MsgBox("Selected file is not a pacer file", , "Error opening file")
+                        Exit Sub
+                    End If
                     ' For example, three records leave eline at 4, so pacersamples is 3.
                     pacersamples = eline - 1
                     pacerloaded = True
@@ -365,7 +370,7 @@ Partial Class MainForm
         ' Stops a running test before the save check so the saved data includes the end of the
         ' run.
         If ButtonStartStop.Text = "Stop" Then StartStopTest()
-        CheckIfSaved()
+        If Not CheckIfSaved() Then Exit Sub
         CleanUpForExit()
     End Sub
     ''' <summary>

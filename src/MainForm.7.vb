@@ -57,13 +57,14 @@ Partial Friend Class MainForm
             f = Me.ListBoxSplitTimeDistance.FindStringExact(PacerDeclaresselectedSampleRate.splitdistance)
             Me.ListBoxSplitTimeDistance.SelectedIndex = f
 
-            Me.TextBoxDistanceCalibration.Text = PacerDeclaresselectedSampleRate.distancecalibration
-            Me.TextBoxHForceOffset.Text = PacerDeclaresselectedSampleRate.hforceoffset
-            Me.TextBoxVForceOffset.Text = PacerDeclaresselectedSampleRate.vforceoffset
-            Me.TextBoxHForceCalFactor.Text = PacerDeclaresselectedSampleRate.hforcecal
-            Me.TextBoxVForceCalFactor.Text = PacerDeclaresselectedSampleRate.vforcecal
-            Me.TextBoxCurve3Friction.Text = PacerDeclaresselectedSampleRate.friction
-            Me.TextBoxCurve3Inertia.Text = PacerDeclaresselectedSampleRate.totalinertia
+            ' The boxes' TextChanged handlers read these back with Val, which takes only a period.
+            Me.TextBoxDistanceCalibration.Text = PacerDeclaresselectedSampleRate.distancecalibration.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxHForceOffset.Text = PacerDeclaresselectedSampleRate.hforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxVForceOffset.Text = PacerDeclaresselectedSampleRate.vforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxHForceCalFactor.Text = PacerDeclaresselectedSampleRate.hforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxVForceCalFactor.Text = PacerDeclaresselectedSampleRate.vforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxCurve3Friction.Text = PacerDeclaresselectedSampleRate.friction.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxCurve3Inertia.Text = PacerDeclaresselectedSampleRate.totalinertia.ToString(System.Globalization.CultureInfo.InvariantCulture)
             Me.CheckBoxCountInStage.Checked = PacerDeclaresselectedSampleRate.countinstage
             ' Any unit name other than "Newtons" selects pounds.
             If PacerDeclaresselectedSampleRate.forceunits = "Newtons" Then

@@ -126,7 +126,7 @@ Partial Friend Class MainForm
                 ' calmode returns to 0 so that a later call to CalZero changes no calibration
                 ' values and only appends a log line.
                 calmode = 0
-                TextBoxHForceOffset.Text = hforceoffset
+                TextBoxHForceOffset.Text = hforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
 
@@ -149,7 +149,7 @@ Partial Friend Class MainForm
                 vforceoffset3 = -vforceoffset3 / (SampleCount - 1) / forceconv / vforcecal
                 vforceoffset4 = -vforceoffset4 / (SampleCount - 1) / forceconv / vforcecal
                 calmode = 0
-                TextBoxVForceOffset.Text = vforceoffset
+                TextBoxVForceOffset.Text = vforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
 
@@ -237,8 +237,9 @@ Partial Friend Class MainForm
         ' kg against readings of 200 and 1000, (490.3325 - 98.0665) / 800 gives 0.4903325.
         hforcecal = (ADHForce2Value - ADHForce1Value) / (ADHForce2 - ADHForce1)
         ' Writing this text fires TextBoxHForceCalFactor_TextChanged, which parses it back with
-        ' Val. The stored factor is therefore the five-decimal rounded value.
-        TextBoxHForceCalFactor.Text = Format$(hforcecal, "0.00000")
+        ' Val. The stored factor is therefore the five-decimal rounded value, written with a
+        ' period whatever the system's decimal separator, as Val reads only that.
+        TextBoxHForceCalFactor.Text = hforcecal.ToString("0.00000", System.Globalization.CultureInfo.InvariantCulture)
     End Sub
     Sub CalculateVForceSlope()
         Dim ADVForce1Value, ADVForce2Value As Single
@@ -259,7 +260,7 @@ Partial Friend Class MainForm
             ADVForce2Value = Val(TextBoxVForce2.Text) * 4.4482216
         End If
         vforcecal = (ADVForce2Value - ADVForce1Value) / (ADVForce2 - ADVForce1)
-        TextBoxVForceCalFactor.Text = Format$(vforcecal, "0.00000")
+        TextBoxVForceCalFactor.Text = vforcecal.ToString("0.00000", System.Globalization.CultureInfo.InvariantCulture)
     End Sub
 
     Private Sub ButtonHForce1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHForce1.Click
@@ -370,7 +371,7 @@ Partial Friend Class MainForm
             If action = "new" Then
                 OpenFileDialog.InitialDirectory = programfolder
                 OpenFileDialog.Filter = "Program files (*.prg)|*.prg|All files (*.*)|*.*"
-                OpenFileDialog.ShowDialog()
+                If OpenFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
                 programfilepath = OpenFileDialog.FileName
             Else
                 programfilepath = programfolder + programfile
@@ -422,6 +423,7 @@ Partial Friend Class MainForm
                 SaveSettings()
             End If
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Error loading program file." & Chr(13) & Chr(10) & ex.ToString)
             Exit Sub
         End Try
@@ -461,6 +463,7 @@ Partial Friend Class MainForm
         ' the toggle.
         If ButtonStartProgram.Text = "Run Program" Then
             ButtonStartProgram.Text = "Stop Program"
+            programstage = 0
             programrunning = True
         Else
             ButtonStartProgram.Text = "Run Program"
@@ -488,7 +491,7 @@ Partial Friend Class MainForm
             SaveFileDialog.InitialDirectory = programfolder
             SaveFileDialog.FileName = programfile
             SaveFileDialog.Filter = "Program files (*.prg)|*.prg|All files (*.*)|*.*"
-            SaveFileDialog.ShowDialog()
+            If SaveFileDialog.ShowDialog() <> DialogResult.OK Then Exit Sub
             filename = SaveFileDialog.FileName
             FileOpen(1, filename, OpenMode.Output)
             ' This header must contain "programfile" for LoadProgramFile to accept the file.
@@ -508,6 +511,7 @@ Partial Friend Class MainForm
             Next
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
             MsgBox("Error saving program file." & Chr(13) & Chr(10) & ex.ToString)
             Exit Sub
         End Try

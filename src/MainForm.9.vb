@@ -14,6 +14,8 @@ Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
     Private g As Boolean
+    ' The stage whose start ProgramStatus has acted on; 0 before the first (ButtonStartProgram).
+    Private programstage As Integer
 
 #Region " Windows Form Designer generated code "
 
@@ -51,9 +53,10 @@ Partial Friend Class MainForm
             ' the entry after it. At an exact boundary the earlier stage wins, because the loop
             ' exits on the first match.
             If PacerDeclaresselectedSampleRate.elapsedtime >= PacerDeclaresselectedSampleRate.Program(stage).start And PacerDeclaresselectedSampleRate.elapsedtime <= PacerDeclaresselectedSampleRate.Program(stage + 1).start Then
-                ' A stage change is detected by the label text. Two consecutive stages with the
-                ' same name therefore count as one: no flash, no brake change and no latch reset.
-                If LabelStage.Text <> "Stage: " & PacerDeclaresselectedSampleRate.Program(stage).stage Then
+                ' A stage change is detected by the stage number, so two consecutive stages with
+                ' the same name each get their flash, brake setting and latch reset.
+                If stage <> programstage Then
+                    programstage = stage
                     LabelStage.Text = "Stage: " & PacerDeclaresselectedSampleRate.Program(stage).stage
                     If CheckBoxVisualStageCue.Checked Then
                         LabelFlashMessage.Text = PacerDeclaresselectedSampleRate.Program(stage).instruction

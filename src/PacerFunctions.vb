@@ -49,21 +49,21 @@ Module PacerFunctions
         Dim flag As Integer
 
         flag = AddToINI("Sampling and Calibration", "samplerate", CStr(SampleRate), configfile)
-        flag = AddToINI("Sampling and Calibration", "distancecalibration", CStr(distancecalibration), configfile)
-        flag = AddToINI("Sampling and Calibration", "hforcecal", CStr(hforcecal), configfile)
-        flag = AddToINI("Sampling and Calibration", "hforceoffset", CStr(hforceoffset), configfile)
-        flag = AddToINI("Sampling and Calibration", "vforcecal", CStr(vforcecal), configfile)
-        flag = AddToINI("Sampling and Calibration", "loadcell1", CStr(loadcell1), configfile)
-        flag = AddToINI("Sampling and Calibration", "loadcell2", CStr(loadcell2), configfile)
-        flag = AddToINI("Sampling and Calibration", "loadcell3", CStr(loadcell3), configfile)
-        flag = AddToINI("Sampling and Calibration", "loadcell4", CStr(loadcell4), configfile)
-        flag = AddToINI("Sampling and Calibration", "vforceoffset", CStr(vforceoffset), configfile)
-        flag = AddToINI("Sampling and Calibration", "vforceoffset1", CStr(vforceoffset1), configfile)
-        flag = AddToINI("Sampling and Calibration", "vforceoffset2", CStr(vforceoffset2), configfile)
-        flag = AddToINI("Sampling and Calibration", "vforceoffset3", CStr(vforceoffset3), configfile)
-        flag = AddToINI("Sampling and Calibration", "vforceoffset4", CStr(vforceoffset4), configfile)
-        flag = AddToINI("Sampling and Calibration", "friction", CStr(friction), configfile)
-        flag = AddToINI("Sampling and Calibration", "totalinertia", CStr(totalinertia), configfile)
+        flag = AddToINI("Sampling and Calibration", "distancecalibration", distancecalibration.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "hforcecal", hforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "hforceoffset", hforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "vforcecal", vforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "loadcell1", loadcell1.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "loadcell2", loadcell2.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "loadcell3", loadcell3.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "loadcell4", loadcell4.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "vforceoffset", vforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "vforceoffset1", vforceoffset1.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "vforceoffset2", vforceoffset2.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "vforceoffset3", vforceoffset3.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "vforceoffset4", vforceoffset4.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "friction", friction.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
+        flag = AddToINI("Sampling and Calibration", "totalinertia", totalinertia.ToString(System.Globalization.CultureInfo.InvariantCulture), configfile)
 
         flag = AddToINI("Files and Folders", "programfile", programfile, configfile)
         flag = AddToINI("Files and Folders", "datafolder", datafolder, configfile)
@@ -212,10 +212,10 @@ Module PacerFunctions
 
         'Check filter
         c = Math.Tan(3.141592654 * Fc / Fs) / 0.6595
-        sqrt2c = Math.Sqrt(2 * c)
+        sqrt2c = Math.Sqrt(2) * c
         csq = c * c
-        ' Example with Fs = 1000 and Fc = 4: c ≈ 0.01906, sqrt2c ≈ 0.1952, csq ≈ 0.000363, a0 ≈
-        ' 0.000304, k ≈ 1.6728, b1 ≈ 1.6722 and b2 ≈ -0.6734.
+        ' Example with Fs = 1000 and Fc = 4: c ≈ 0.01906, sqrt2c ≈ 0.02695, csq ≈ 0.000363, a0 ≈
+        ' 0.000353, k ≈ 1.9468, b1 ≈ 1.9461 and b2 ≈ -0.9475.
         a0 = csq / (1 + sqrt2c + csq)
         a1 = a0 * 2
         a2 = a0
@@ -939,7 +939,7 @@ Module PacerFunctions
         If leftmaxstrike > leftminstrike And leftmaxstrike <> 0 And leftminstrike <> 0 Then
             If SampleRate <> 0 Then RTStrideFrequency = ((leftmaxstrike - leftminstrike) * 2) / SampleRate
         End If
-        If SampleRate <> 0 Then RTStrideFrequency = 1 / ((leftmaxstrike - rightsuppx) / SampleRate)
+        If SampleRate <> 0 And leftmaxstrike <> rightsuppx Then RTStrideFrequency = 1 / ((leftmaxstrike - rightsuppx) / SampleRate)
 
         If rightdistance0 <> 0 Then RTStrideLengthPerc = ((rightdistance0 - rightdistance1) / rightdistance0) * 100
 
@@ -1193,7 +1193,7 @@ Module PacerFunctions
                 ' vforcezerocross moves to this strike only afterwards.
                 If flytoflag2 = True And stepcount > 0 Then
                     steplength(stepcount) = distance(i) - distance(vforcezerocross)
-                    steprate(stepcount) = 1 / (footstriketime(stepcount) - footstriketime(stepcount - 1))
+                    steprate(stepcount) = 1 / (footstriketime(flightcount) - footstriketime(flightcount - 1))
                     flighttime(flightcount) = footstriketime(flightcount) - toeofftime(stepcount)
                     vforcezerocross = i
                 End If
@@ -1234,9 +1234,9 @@ Module PacerFunctions
     'Parses the string with the following format and extract add to the data structures
     '0.05 sec  meters m/sec Newtons kjoules Watts
     Public Sub ParseUnitsFromDataFile(ByVal units As String)
-        ' Tokens are taken in order: time, distance, speed, force, work, power. Each must be
-        ' followed by a space, the power token included; otherwise IndexOf returns -1 and
-        ' Substring throws. Trim lets several spaces separate tokens.
+        ' Tokens are taken in order: time, distance, speed, force, work, power. Each is followed
+        ' by a space, which is added after the power token when the line ends there. Trim lets
+        ' several spaces separate tokens.
         timeunits = Trim(units.Substring(0, units.IndexOf(" ")))
         units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" ")))
         distanceunits = Trim(units.Substring(0, units.IndexOf(" ")))
@@ -1246,7 +1246,7 @@ Module PacerFunctions
         forceunits = Trim(units.Substring(0, units.IndexOf(" ")))
         units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" ")))
         workunits = Trim(units.Substring(0, units.IndexOf(" ")))
-        units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" ")))
+        units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" "))) & " "
         powerunits = Trim(units.Substring(0, units.IndexOf(" ")))
         units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" ")))
     End Sub
@@ -1287,14 +1287,14 @@ Module PacerFunctions
     End Sub
 
     ''' <summary>
-    ''' Each work(i) holds the product for one sample interval, not a running total, and is positive
-    ''' when distance falls from i - 1 to i. work(0) is left unchanged.
+    ''' Each work(i) is the running total, as on the Force 3: work(i - 1) plus the work of the
+    ''' interval, the h-force's size times the distance covered. work(0) is left unchanged.
     ''' </summary>
     Public Sub Calculatecurve3Work()
         Dim i As Integer
         work(1) = (hforce(1) * distance(1))
         For i = 2 To SampleCount Step 1
-            work(i) = (Math.Abs(hforce(i)) * (distance(i - 1) - distance(i)))
+            work(i) = work(i - 1) + (Math.Abs(hforce(i)) * (distance(i) - distance(i - 1)))
         Next i
     End Sub
 

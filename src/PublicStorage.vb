@@ -210,11 +210,13 @@ Module PublicStorage
     Public XPV6BuzzerEnableOnSwitch As Byte = 1
     Public XPV6ADChannelFlags As Integer = 15
     Public XPV6SampleRate As Integer = 0
-    Public NonSerialNumberPassword As String = "zgorhp"
-    Public EditDevicePassword As String = "zpghor"
+    ' The interface passwords come from the application settings (My Project/Settings.settings),
+    ' which the program's .config file can set without a new build.
+    Public NonSerialNumberPassword As String = My.Settings.NonSerialNumberPassword
+    Public EditDevicePassword As String = My.Settings.EditDevicePassword
 #End Region
 #Region "New variables for XPV7"
-    Public SerialNumberSpecificPassword As String = "phrogz"
+    Public SerialNumberSpecificPassword As String = My.Settings.SerialNumberSpecificPassword
     Public SerialResult As Integer = 0
 #End Region
 #Region "Fields for XPVP receive"

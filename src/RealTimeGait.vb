@@ -2,6 +2,8 @@ Imports Steema.TeeChart
 
 Public Class RealTimeGait
 	Public RTMin As Single, RTMax As Single, RTSymmetryIndex As Single, AVGSymmetry As Single, AVGStrideLength As Single, AVGStrideFrequency As Single, stepsreset As Integer, totalsteps As Integer, prevtotalsteps As Integer
+	' The steps whose index AVGSymmetry sums: those since the window opened or the index was reset.
+	Private symmetrysteps As Integer
 	Private Sub TimerRTGait_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerRTGait.Tick
 		If PacerDeclaresselectedSampleRate.RTWalk Then
 			LabelWalkOrRun.Text = "WALK"
@@ -32,6 +34,7 @@ Public Class RealTimeGait
 		' Work runs only when the step total changes, so the display holds steady between steps.
 		If totalsteps <> prevtotalsteps Then
 			prevtotalsteps = totalsteps
+			symmetrysteps += 1
 
 			' Every 10 left steps since the last restart, min/max and the axis go back to ±20.
 			' Zeroing stepsreset on Reset makes this fire on the next step once left steps reach
@@ -43,8 +46,9 @@ Public Class RealTimeGait
 				TChart1.Axes.Bottom.SetMinMax(-20, 20)
 			End If
 
-			' The checks below run in order and each match overwrites the last, so the last
-			' matching line sets the index. With no box checked, the previous index is kept.
+			' The checks below run from one box up to all four, and each match overwrites the last,
+			' so the line naming every checked box sets the index to their mean. With no box checked,
+			' the previous index is kept.
 			If CheckBoxCT.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTContactTimePerc
 			If CheckBoxFT.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTFlightTimePerc
 			If CheckBoxVF.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTVForcePerc
@@ -53,22 +57,21 @@ Public Class RealTimeGait
 			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc) / 2
 			If CheckBoxCT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 2
 			If CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 2
+			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 2
+			If CheckBoxSL.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc) / 2
+			If CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 2
 
 			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
 			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 3
 			If CheckBoxCT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 3
+			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
+			If CheckBoxVF.Checked = True And CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
 
 			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 4
 
-			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 2
-			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
-			If CheckBoxSL.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc) / 2
-			If CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 2
-			If CheckBoxVF.Checked = True And CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
-
 			' Out-of-range values fall back to the running average, which is the sum divided by
-			' total steps.
-			If RTSymmetryIndex > 50 Or RTSymmetryIndex < -50 Then RTSymmetryIndex = AVGSymmetry / totalsteps
+			' the steps it sums.
+			If RTSymmetryIndex > 50 Or RTSymmetryIndex < -50 Then RTSymmetryIndex = AVGSymmetry / symmetrysteps
 
 			If RTSymmetryIndex = 0 Then RTSymmetryIndex = 1
 
@@ -85,7 +88,7 @@ Public Class RealTimeGait
 			' AVGSymmetry is a running sum. The label shows sum over steps, e.g. 4 + 6 over 2
 			' steps gives 5.0.
 			AVGSymmetry = AVGSymmetry + RTSymmetryIndex
-			If totalsteps > 0 Then LabelAVGSymmetry.Text = Format(AVGSymmetry / totalsteps, "0.0")
+			If symmetrysteps > 0 Then LabelAVGSymmetry.Text = Format(AVGSymmetry / symmetrysteps, "0.0")
 
 			LabelAvgStrideLength.Text = Format(PacerDeclaresselectedSampleRate.RTStrideLength, "0.00")
 
@@ -110,6 +113,7 @@ Public Class RealTimeGait
 		RTMax = 0
 		RTSymmetryIndex = 0
 		AVGSymmetry = 0
+		symmetrysteps = 0
 		stepsreset = 0
 		totalsteps = 0
 		prevtotalsteps = 0
@@ -133,6 +137,7 @@ Public Class RealTimeGait
 	End Sub
 	Private Sub ButtonResetIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonResetIndex.Click
 		AVGSymmetry = 0
+		symmetrysteps = 0
 		stepsreset = 0
 		totalsteps = 0
 		prevtotalsteps = 0

@@ -223,7 +223,7 @@ Public Class XPVn_Support
         ' NOTES: See also function: ShowConnectedDevice for connected device function value.
         ' *************************************************************************************************************
         Dim Resp As Boolean = True
-        If Not IsDeviceAnXPV6() Or Not IsDeviceAnXPV7() Or Not IsDeviceAnXPV8() Then Resp = True Else Resp = False
+        If IsDeviceAnXPV6() Or IsDeviceAnXPV7() Or IsDeviceAnXPV8() Then Resp = True Else Resp = False
         Return (Resp)
     End Function 'IsAnyKnownDeviceConnected
     ''' <summary>
@@ -315,7 +315,7 @@ Public Class XPVn_Support
 
         ' *** IS THE DEVICE CONFIGURED AS EACH XPV6 PRODUCT? ***
         If RetVal = True Then
-            If Flag Then StopCommand = Chr(&HC8S) ' START command as XPV6
+            If Flag Then StartCommand = Chr(&HC8S) ' START command as XPV6
             If Not Flag Then StopCommand = Chr(&HC9S) ' RESET command at XPV6
         End If
         StartCommand = Chr(&HC8S) ' START command as XPV6
@@ -1228,7 +1228,8 @@ Public Class XPVn_Support
                         If XPVnInformation(InfoStatus, DeviceBaudRate) = False Then XPVn(255, DeviceBaudRate) 'FAIL: RESTART
                         ' *** CHANGE TO CHECK IF THE DEVICE NEEDS CONFIGURATION ***
                         If PCB_Options = "" Then XPVn(255, DeviceBaudRate)
-                        XPVn(20, DeviceBaudRate)
+                        ' Calibration data is asked for only when no restart was asked for above.
+                        If Read_Function <> 255 Then XPVn(20, DeviceBaudRate)
                     End If
                 End If
 
@@ -1306,7 +1307,7 @@ Public Class XPVn_Support
                         XPVn(255, DeviceBaudRate) ' switch device or baud rate
                     End If
                 End If
-                XPVn(70, DeviceBaudRate) ' Go to standby now.
+                If Read_Function <> 255 Then XPVn(70, DeviceBaudRate) ' Go to standby now, unless restarting.
 
             Case 25 ' *** REQUEST XPV7 AWAKE STATUS ***
                 ' The reply must hold exactly "XPV7 AWAKE" before its first comma. A reply with no
@@ -1322,8 +1323,8 @@ Public Class XPVn_Support
                 If USBDisconnection Then
                     XPVn(70, DeviceBaudRate) ' Assume failure because of no connection
                 Else
-                    XPVn(10, DeviceBaudRate)
                     WaitFor_mS(10)
+                    XPVn(10, DeviceBaudRate) ' Its 600 ms wait for the reply replaces the 10 ms.
                 End If
 
             Case 252 ' When Closing USB, stops the timer without reponse if function is executed after close ...
@@ -2107,9 +2108,9 @@ Public Class XPVn_Support
         End If
 
         '****************************************************************
-        If Function_Type <> 90 Then
-            ' Code 90 carries the D/A value in LocalBaudRate, so it skips reopening the port and
-            ' leaves DeviceBaudRate alone.
+        If Function_Type <> 90 And (Function_Type < 192 Or Function_Type > 206) Then
+            ' Code 90 carries the D/A value in LocalBaudRate, and the XPV6 commands 192 to 206
+            ' their data, so these skip reopening the port and leave DeviceBaudRate alone.
             Open_USB_Device(LocalBaudRate)
             DeviceBaudRate = LocalBaudRate
         End If
@@ -2845,7 +2846,7 @@ Public Class XPVn_Support
         If (TopByte > 90) And (TopByte < 97) Then Exit Function ' Fail
         If TopByte > 122 Then Exit Function
         If TopByte > 64 Then TopByte -= 7
-        If TopByte > 97 Then TopByte -= 6
+        If TopByte >= 97 - 7 Then TopByte -= 6 ' a lower-case letter, 97 and up before the 7 above
         Select Case TopByte
             Case 50
                 TopByte = 51

@@ -35,6 +35,30 @@ Namespace My
                 Me("XPV6Channels") = value
             End Set
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("zgorhp")> _
+        Public ReadOnly Property NonSerialNumberPassword() As String
+            Get
+                Return CType(Me("NonSerialNumberPassword"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("zpghor")> _
+        Public ReadOnly Property EditDevicePassword() As String
+            Get
+                Return CType(Me("EditDevicePassword"), String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("phrogz")> _
+        Public ReadOnly Property SerialNumberSpecificPassword() As String
+            Get
+                Return CType(Me("SerialNumberSpecificPassword"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 

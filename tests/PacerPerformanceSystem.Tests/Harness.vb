@@ -14,6 +14,8 @@ Friend Module Harness
     ''' <summary>The title and text of every message box and dialog the program showed.</summary>
     Public ReadOnly Messages As New List(Of String)
     Public PublicDocs As String
+    ''' <summary>How the next file dialogs are answered: OK keeps the name the test gave the dialog.</summary>
+    Public FileDialogAnswer As DialogResult
 
     Public Sub OnUI(ByVal body As Action)
         If uiThread Is Nothing Then
@@ -65,6 +67,7 @@ Friend Module Harness
             dialogTimer = New System.Windows.Forms.Timer With {.Interval = 50, .Enabled = True}
         End If
         Messages.Clear()
+        FileDialogAnswer = DialogResult.OK
         Dim main = forms.MainForm
         main.Show()
         Pump(0.2)
@@ -82,6 +85,11 @@ Friend Module Harness
         Return True
     End Function
 
+    ''' <summary>Clicks a button whether or not its tab is shown, as the program's own clicks do.</summary>
+    Public Sub Click(ByVal button As Button)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
+    End Sub
+
     Public Sub Pump(ByVal seconds As Double)
         WaitFor(Function() False, seconds)
     End Sub
@@ -91,7 +99,13 @@ Friend Module Harness
             If dialog.Modal AndAlso Not dialog.GetType().Namespace.StartsWith("PacerPerformanceSystem") Then
                 Dim textField = dialog.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Messages.Add(dialog.Text & ": " & If(textField Is Nothing, "", CStr(textField.GetValue(dialog))))
-                dialog.Close()
+                ' A file dialog (CommonDialog's DialogForm) is answered as its Open or Save button would;
+                ' any other dialog is closed (Cancel).
+                If dialog.GetType().Name = "DialogForm" And FileDialogAnswer = DialogResult.OK Then
+                    CType(dialog.AcceptButton, Button).PerformClick()
+                Else
+                    dialog.Close()
+                End If
             End If
         Next
     End Sub

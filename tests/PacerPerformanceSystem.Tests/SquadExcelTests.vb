@@ -94,7 +94,7 @@ Public Class SquadExcelTests
                      Assert.Equal("TotalDistance", summary.Cell("F2").GetString())
                      Assert.True(summary.Cell("F2").Style.Font.Bold)
                      Assert.Equal("P2", summary.Cell("B3").GetString())
-                     Assert.Equal("BobKay", summary.Cell("C3").GetString())
+                     Assert.Equal("Bob Kay", summary.Cell("C3").GetString())
                      Assert.Equal("12.500", summary.Cell("E3").GetString())
                      Assert.Equal("50.250", summary.Cell("F3").GetString())
                      Assert.Equal("7.500", summary.Cell("H3").GetString())

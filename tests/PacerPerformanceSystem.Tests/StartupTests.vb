@@ -14,6 +14,33 @@ Public Class StartupTests
     End Sub
 End Class
 
+Public Class CommaDecimalTests
+    <Fact>
+    Public Sub OnACommaDecimalSystemTheCalibrationFactorsKeepTheirValue()
+        OnUI(Sub()
+                 Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+                 Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                 Try
+                     Dim main = StartProgram()
+                     ' The shipped PPSConfig.ini's factor, through the Options tab's box.
+                     Assert.Equal(0.1!, hforcecal)
+                     ' A two-point slope as the calibration runs leave it: 100 N more for 1000 counts more.
+                     ADVForce1 = 2000
+                     ADVForce2 = 3000
+                     main.RadioButtonNUnits.Checked = True
+                     main.TextBoxVForce1.Text = "100"
+                     main.TextBoxVForce2.Text = "200"
+                     main.CalculateVForceSlope()
+                     Assert.Equal(0.1!, vforcecal)
+                     SaveSettings()
+                     Assert.Equal("0.1", GetFromINI("Sampling and Calibration", "vforcecal", "", configfile))
+                 Finally
+                     Threading.Thread.CurrentThread.CurrentCulture = culture
+                 End Try
+             End Sub)
+    End Sub
+End Class
+
 Public Class LicenceTests
     <Fact>
     Public Sub ACurve3InterfaceWithoutALicenceIsForDemonstrationOnly()

@@ -11,6 +11,7 @@ Public Class TrialTests
         Environment.SetEnvironmentVariable("PPS_XPV_MODEL", model)
         ' The program's module state outlives a window; a freshly started program has none of it.
         WasConnected = False
+        PreProg = False
         Run_Flag = False
         collectingdata = False
         Dim main = StartProgram()
@@ -20,10 +21,6 @@ Public Class TrialTests
         main.TextBoxVForceCalFactor.Text = "0.1"
         Return main
     End Function
-
-    Private Sub Click(ByVal button As Button)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, {EventArgs.Empty})
-    End Sub
 
     ''' <summary>A run that stops itself (end point or calibration), with the resting load in kg.</summary>
     Private Sub RunUntilStopped(ByVal button As Button, ByVal load As String)
@@ -201,7 +198,23 @@ Public Class TrialTests
                  Pump(0.3)
                  Assert.True(leftsteps >= 3 And rightsteps >= 3, $"left {leftsteps} right {rightsteps}")
                  Assert.InRange(leftsteps - rightsteps, -1, 1)
-                 Assert.Equal(CStr(rightsteps), Global.PacerPerformanceSystem.My.MyProject.Forms.RealTimeGait.LabelRightSteps.Text)
+                 Dim gait = Global.PacerPerformanceSystem.My.MyProject.Forms.RealTimeGait
+                 Assert.Equal(CStr(rightsteps), gait.LabelRightSteps.Text)
+                 Assert.NotEqual("NA", gait.LabelAvgStrideFrequency.Text)
+                 ' The index is the mean of the three measures ticked; after Reset the average is
+                 ' over the steps since.
+                 gait.CheckBoxCT.Checked = True
+                 gait.CheckBoxFT.Checked = True
+                 gait.CheckBoxVF.Checked = True
+                 gait.CheckBoxSL.Checked = False
+                 RTContactTimePerc = 3
+                 RTFlightTimePerc = 6
+                 RTVForcePerc = 12
+                 Click(gait.ButtonResetIndex)
+                 leftsteps += 1
+                 Pump(0.3)
+                 Assert.Equal(7.0, CDbl(gait.HorizBar1.XValues(0)), 3)
+                 Assert.Equal("7.0", gait.LabelAVGSymmetry.Text)
              End Sub)
     End Sub
 
@@ -209,9 +222,10 @@ Public Class TrialTests
     Public Sub ProgramRunsItsStagesWithItsPacerAndStopsAfterTheLast()
         OnUI(Sub()
                  Dim main = Connected()
-                 Dim stages = {"walk,0,2,10", "run,1.5,4,30", "end,3,0,0"}
-                 For row = 1 To 5
-                     Dim f = If(row <= 3, stages(row - 1), ",,,").Split(","c)
+                 ' Two stages of the same name, each with its own load.
+                 Dim stages = {"walk,0,2,10", "run,1,4,20", "run,2,4,30", "end,3,0,0"}
+                 For row = 1 To 6
+                     Dim f = If(row <= 4, stages(row - 1), ",,,").Split(","c)
                      For c = 0 To 3
                          main.GridProgram(row, c).Value = f(c)
                      Next
@@ -224,7 +238,8 @@ Public Class TrialTests
                  ' The pacer has a point per sample, as the trial, so it lasts as long as the program.
                  Assert.NotEqual("pacer finished", main.LabelPacerPosition.Text)
                  Assert.Equal(main.LabelPacerDistance.Text, Global.PacerPerformanceSystem.My.MyProject.Forms.Console.LabelScore.Text.TrimStart("+"c))
-                 Assert.Equal(30D, main.NumericUpDownBrake.Value)
+                 Assert.Equal(20D, main.NumericUpDownBrake.Value)
+                 Assert.True(WaitFor(Function() main.NumericUpDownBrake.Value = 30D, 2), "the second run stage kept the load of the first")
                  Assert.True(WaitFor(Function() Not collectingdata, 4), "the program did not stop")
                  Assert.Equal("Run Program", main.ButtonStartProgram.Text)
                  Assert.InRange(timepoint(SampleCount), 3.0!, 3.6!)
@@ -232,7 +247,7 @@ Public Class TrialTests
     End Sub
 
     <Fact>
-    Public Sub OnTheCurve3TheStopRebuildsTheWorkOfEachInterval()
+    Public Sub OnTheCurve3TheStopRebuildsTheWorkDone()
         OnUI(Sub()
                  Dim main = Connected()
                  main.RadioButtoncurve3.Checked = True
@@ -243,7 +258,9 @@ Public Class TrialTests
                  hforcefiltercutoff = 0
                  RunUntilStopped(main.ButtonStartStop, Nothing)
                  Dim k = SampleCount \ 2
-                 Assert.Equal(Math.Abs(hforce(k)) * (distance(k - 1) - distance(k)), work(k), 3)
+                 ' A running total, as on the Force 3, that grows as the belt turns.
+                 Assert.Equal(work(k - 1) + Math.Abs(hforce(k)) * (distance(k) - distance(k - 1)), work(k), 3)
+                 Assert.True(work(SampleCount) > work(k) And work(k) > 0, $"work {work(k)} then {work(SampleCount)}")
              End Sub)
     End Sub
 
@@ -279,6 +296,19 @@ Public Class TrialTests
                  Assert.Equal("Start", main.ButtonStartStop.Text)
                  Assert.True(main.USBConnectionTimer.Enabled)
                  Assert.Contains("Trial not started", main.TextBoxStatus.Text)
+                 Assert.False(New XPVn_Support().IsAnyKnownDeviceConnected())
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelOnTheUnsavedPromptLeavesTheTrialUnstarted()
+        OnUI(Sub()
+                 Dim main = Connected()
+                 datasaved = False
+                 Click(main.ButtonStartStop)
+                 Assert.Contains(Messages, Function(m) m.Contains("You have not saved the data"))
+                 Assert.False(collectingdata)
+                 Assert.Equal("Start", main.ButtonStartStop.Text)
              End Sub)
     End Sub
 End Class
