@@ -22,7 +22,7 @@ End Class
 ''' Shared state for the whole program. Arrays declared with upper bound N hold N + 1 elements,
 ''' indexed from 0.
 ''' </summary>
-Module PacerDeclaresselectedSampleRate
+Module PacerDeclares
     ''' <summary>
     ''' Declared with the ANSI entry point, so command strings are passed as single-byte text.
     ''' </summary>

@@ -30,16 +30,16 @@ Partial Friend Class MainForm
         Dim tmpcount As Integer
         ' This axis-based value is overwritten further down by graphend minus graphstart, so only
         ' the selected span reaches the report.
-        PacerDeclaresselectedSampleRate.totaltime = TChartGraphs.Axes.Bottom.Maximum - TChartGraphs.Axes.Bottom.Minimum
+        PacerDeclares.totaltime = TChartGraphs.Axes.Bottom.Maximum - TChartGraphs.Axes.Bottom.Minimum
         ' Peaks start at zero, so only a positive value can set a peak and its time of peak.
-        PacerDeclaresselectedSampleRate.peakhforce = 0
-        PacerDeclaresselectedSampleRate.peakvforce = 0
-        PacerDeclaresselectedSampleRate.peakpower = 0
-        PacerDeclaresselectedSampleRate.peakvelocity = 0
-        PacerDeclaresselectedSampleRate.avgvelocity = 0
-        PacerDeclaresselectedSampleRate.avgpower = 0
-        PacerDeclaresselectedSampleRate.avghforce = 0
-        PacerDeclaresselectedSampleRate.avgvforce = 0
+        PacerDeclares.peakhforce = 0
+        PacerDeclares.peakvforce = 0
+        PacerDeclares.peakpower = 0
+        PacerDeclares.peakvelocity = 0
+        PacerDeclares.avgvelocity = 0
+        PacerDeclares.avgpower = 0
+        PacerDeclares.avghforce = 0
+        PacerDeclares.avgvforce = 0
         tmpcount = 0
         Dim distancestart As Single
         Dim distancefound As Boolean = False
@@ -48,94 +48,94 @@ Partial Friend Class MainForm
 
         ' Equal start and end means no span was picked, so the whole recording is used, from 0 to
         ' the time of the last sample.
-        If PacerDeclaresselectedSampleRate.graphstart = PacerDeclaresselectedSampleRate.graphend Then
+        If PacerDeclares.graphstart = PacerDeclares.graphend Then
             'no points selected
-            PacerDeclaresselectedSampleRate.graphstart = 0
-            PacerDeclaresselectedSampleRate.graphend = PacerDeclaresselectedSampleRate.timepoint(PublicStorage.SampleCount)
+            PacerDeclares.graphstart = 0
+            PacerDeclares.graphend = PacerDeclares.timepoint(PublicStorage.SampleCount)
         End If
 
         For count = 1 To PublicStorage.SampleCount
-            If PacerDeclaresselectedSampleRate.timepoint(count) >= PacerDeclaresselectedSampleRate.graphstart And PacerDeclaresselectedSampleRate.timepoint(count) <= PacerDeclaresselectedSampleRate.graphend Then
+            If PacerDeclares.timepoint(count) >= PacerDeclares.graphstart And PacerDeclares.timepoint(count) <= PacerDeclares.graphend Then
                 ' The first sample inside the span gives the start distance; later samples in the
                 ' span leave it alone.
                 If distancefound = False Then
-                    distancestart = PacerDeclaresselectedSampleRate.distance(count) 'get the start distance traversed at the start time
+                    distancestart = PacerDeclares.distance(count) 'get the start distance traversed at the start time
                     distancefound = True
                     ' The split marks passed before the span are skipped: the first one looked for
                     ' is the first beyond the start distance.
-                    If PacerDeclaresselectedSampleRate.splitdistance > 0 Then splitinterval = Int(distancestart / PacerDeclaresselectedSampleRate.splitdistance) + 1
+                    If PacerDeclares.splitdistance > 0 Then splitinterval = Int(distancestart / PacerDeclares.splitdistance) + 1
                     firstsplit = splitinterval
                 End If
                 ' The end distance comes from an in-span sample whose next sample lies at or
                 ' beyond graphend.
-                If PacerDeclaresselectedSampleRate.timepoint(count) <= PacerDeclaresselectedSampleRate.graphend And PacerDeclaresselectedSampleRate.timepoint(count + 1) >= PacerDeclaresselectedSampleRate.graphend Then
+                If PacerDeclares.timepoint(count) <= PacerDeclares.graphend And PacerDeclares.timepoint(count + 1) >= PacerDeclares.graphend Then
                     'at end of bout
-                    distanceend = PacerDeclaresselectedSampleRate.distance(count)
+                    distanceend = PacerDeclares.distance(count)
                 End If
-                PacerDeclaresselectedSampleRate.avgvelocity += PacerDeclaresselectedSampleRate.velocity(count)
+                PacerDeclares.avgvelocity += PacerDeclares.velocity(count)
                 ' Strict greater-than keeps the earliest time when the peak value repeats.
-                If PacerDeclaresselectedSampleRate.velocity(count) > PacerDeclaresselectedSampleRate.peakvelocity Then
-                    PacerDeclaresselectedSampleRate.peakvelocity = PacerDeclaresselectedSampleRate.velocity(count)
-                    PacerDeclaresselectedSampleRate.tmpkvelocity = PacerDeclaresselectedSampleRate.timepoint(count)
+                If PacerDeclares.velocity(count) > PacerDeclares.peakvelocity Then
+                    PacerDeclares.peakvelocity = PacerDeclares.velocity(count)
+                    PacerDeclares.tmpkvelocity = PacerDeclares.timepoint(count)
                 End If
                 If count >= 1 Then
                     ' The start speed is taken from the sample whose neighbours straddle
                     ' graphstart.
-                    If PacerDeclaresselectedSampleRate.timepoint(count - 1) <= PacerDeclaresselectedSampleRate.graphstart And PacerDeclaresselectedSampleRate.timepoint(count + 1) > PacerDeclaresselectedSampleRate.graphstart Then
+                    If PacerDeclares.timepoint(count - 1) <= PacerDeclares.graphstart And PacerDeclares.timepoint(count + 1) > PacerDeclares.graphstart Then
                         'start point
-                        velprofile(0) = PacerDeclaresselectedSampleRate.velocity(count)
+                        velprofile(0) = PacerDeclares.velocity(count)
                     End If
                     ' Each 10 s mark is caught on the one sample where elapsed time first reaches
                     ' it, with the previous sample still below. For example, samples at 9.98 s and
                     ' 10.02 s after the start give the 10 s speed from the 10.02 s sample.
-                    If PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.graphstart >= 10 And PacerDeclaresselectedSampleRate.timepoint(count - 1) - PacerDeclaresselectedSampleRate.graphstart < 10 Then
-                        velprofile(1) = PacerDeclaresselectedSampleRate.velocity(count)
+                    If PacerDeclares.timepoint(count) - PacerDeclares.graphstart >= 10 And PacerDeclares.timepoint(count - 1) - PacerDeclares.graphstart < 10 Then
+                        velprofile(1) = PacerDeclares.velocity(count)
                     End If
-                    If PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.graphstart >= 20 And PacerDeclaresselectedSampleRate.timepoint(count - 1) - PacerDeclaresselectedSampleRate.graphstart < 20 Then
-                        velprofile(2) = PacerDeclaresselectedSampleRate.velocity(count)
+                    If PacerDeclares.timepoint(count) - PacerDeclares.graphstart >= 20 And PacerDeclares.timepoint(count - 1) - PacerDeclares.graphstart < 20 Then
+                        velprofile(2) = PacerDeclares.velocity(count)
                     End If
-                    If PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.graphstart >= 30 And PacerDeclaresselectedSampleRate.timepoint(count - 1) - PacerDeclaresselectedSampleRate.graphstart < 30 Then
-                        velprofile(3) = PacerDeclaresselectedSampleRate.velocity(count)
+                    If PacerDeclares.timepoint(count) - PacerDeclares.graphstart >= 30 And PacerDeclares.timepoint(count - 1) - PacerDeclares.graphstart < 30 Then
+                        velprofile(3) = PacerDeclares.velocity(count)
                     End If
-                    If PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.graphstart >= 40 And PacerDeclaresselectedSampleRate.timepoint(count - 1) - PacerDeclaresselectedSampleRate.graphstart < 40 Then
-                        velprofile(4) = PacerDeclaresselectedSampleRate.velocity(count)
+                    If PacerDeclares.timepoint(count) - PacerDeclares.graphstart >= 40 And PacerDeclares.timepoint(count - 1) - PacerDeclares.graphstart < 40 Then
+                        velprofile(4) = PacerDeclares.velocity(count)
                     End If
-                    If PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.graphstart >= 50 And PacerDeclaresselectedSampleRate.timepoint(count - 1) - PacerDeclaresselectedSampleRate.graphstart < 50 Then
-                        velprofile(5) = PacerDeclaresselectedSampleRate.velocity(count)
+                    If PacerDeclares.timepoint(count) - PacerDeclares.graphstart >= 50 And PacerDeclares.timepoint(count - 1) - PacerDeclares.graphstart < 50 Then
+                        velprofile(5) = PacerDeclares.velocity(count)
                     End If
-                    If PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.graphstart >= 60 And PacerDeclaresselectedSampleRate.timepoint(count - 1) - PacerDeclaresselectedSampleRate.graphstart < 60 Then
-                        velprofile(6) = PacerDeclaresselectedSampleRate.velocity(count)
+                    If PacerDeclares.timepoint(count) - PacerDeclares.graphstart >= 60 And PacerDeclares.timepoint(count - 1) - PacerDeclares.graphstart < 60 Then
+                        velprofile(6) = PacerDeclares.velocity(count)
                     End If
                 End If
-                PacerDeclaresselectedSampleRate.avgpower += PacerDeclaresselectedSampleRate.power(count)
-                If PacerDeclaresselectedSampleRate.power(count) > PacerDeclaresselectedSampleRate.peakpower Then
-                    PacerDeclaresselectedSampleRate.peakpower = PacerDeclaresselectedSampleRate.power(count)
-                    PacerDeclaresselectedSampleRate.tmpkpower = PacerDeclaresselectedSampleRate.timepoint(count)
+                PacerDeclares.avgpower += PacerDeclares.power(count)
+                If PacerDeclares.power(count) > PacerDeclares.peakpower Then
+                    PacerDeclares.peakpower = PacerDeclares.power(count)
+                    PacerDeclares.tmpkpower = PacerDeclares.timepoint(count)
                 End If
-                PacerDeclaresselectedSampleRate.avghforce += PacerDeclaresselectedSampleRate.hforce(count)
-                If PacerDeclaresselectedSampleRate.hforce(count) > PacerDeclaresselectedSampleRate.peakhforce Then
-                    PacerDeclaresselectedSampleRate.peakhforce = PacerDeclaresselectedSampleRate.hforce(count)
-                    PacerDeclaresselectedSampleRate.tmpkhforce = PacerDeclaresselectedSampleRate.timepoint(count)
+                PacerDeclares.avghforce += PacerDeclares.hforce(count)
+                If PacerDeclares.hforce(count) > PacerDeclares.peakhforce Then
+                    PacerDeclares.peakhforce = PacerDeclares.hforce(count)
+                    PacerDeclares.tmpkhforce = PacerDeclares.timepoint(count)
                 End If
-                PacerDeclaresselectedSampleRate.avgvforce += PacerDeclaresselectedSampleRate.vforce(count)
-                If PacerDeclaresselectedSampleRate.vforce(count) > PacerDeclaresselectedSampleRate.peakvforce Then
-                    PacerDeclaresselectedSampleRate.peakvforce = PacerDeclaresselectedSampleRate.vforce(count)
-                    PacerDeclaresselectedSampleRate.tmpkvforce = PacerDeclaresselectedSampleRate.timepoint(count)
+                PacerDeclares.avgvforce += PacerDeclares.vforce(count)
+                If PacerDeclares.vforce(count) > PacerDeclares.peakvforce Then
+                    PacerDeclares.peakvforce = PacerDeclares.vforce(count)
+                    PacerDeclares.tmpkvforce = PacerDeclares.timepoint(count)
                 End If
                 ' The cap of 100 matches the upper bound of splittimes, since splitinterval
                 ' indexes it directly.
                 If count > 1 And splitinterval <= 100 Then
                     ' A split mark is crossed when it lies between the previous and current sample
                     ' distances. Only one mark is recorded per sample.
-                    If splitinterval * PacerDeclaresselectedSampleRate.splitdistance >= PacerDeclaresselectedSampleRate.distance(count - 1) And splitinterval * PacerDeclaresselectedSampleRate.splitdistance <= PacerDeclaresselectedSampleRate.distance(count) Then
+                    If splitinterval * PacerDeclares.splitdistance >= PacerDeclares.distance(count - 1) And splitinterval * PacerDeclares.splitdistance <= PacerDeclares.distance(count) Then
                         'find interpolated time - between samples
-                        tmptime = PacerDeclaresselectedSampleRate.timepoint(count) - PacerDeclaresselectedSampleRate.timepoint(count - 1)
+                        tmptime = PacerDeclares.timepoint(count) - PacerDeclares.timepoint(count - 1)
                         ' This is the fraction of the way between the two samples where the mark
                         ' falls. For example, with a split distance of 10, distances 9.5 and 10.5,
                         ' and times 1.00 and 1.10 s, the fraction is 0.5 and the split time is
                         ' 1.05 s.
-                        tmpdistance = (splitinterval * PacerDeclaresselectedSampleRate.splitdistance - PacerDeclaresselectedSampleRate.distance(count - 1)) / (PacerDeclaresselectedSampleRate.distance(count) - PacerDeclaresselectedSampleRate.distance(count - 1))
-                        splittimes(splitinterval) = PacerDeclaresselectedSampleRate.timepoint(count - 1) + (tmptime * tmpdistance)
+                        tmpdistance = (splitinterval * PacerDeclares.splitdistance - PacerDeclares.distance(count - 1)) / (PacerDeclares.distance(count) - PacerDeclares.distance(count - 1))
+                        splittimes(splitinterval) = PacerDeclares.timepoint(count - 1) + (tmptime * tmpdistance)
                         splitinterval += 1
                     End If
                 End If
@@ -145,105 +145,105 @@ Partial Friend Class MainForm
             End If
         Next count
 
-        PacerDeclaresselectedSampleRate.rightcount = 0
-        PacerDeclaresselectedSampleRate.averagerightsteplength = 0
-        PacerDeclaresselectedSampleRate.averagerightsteprate = 0
-        PacerDeclaresselectedSampleRate.averagerightstephforce = 0
-        PacerDeclaresselectedSampleRate.averagerightstepvforce = 0
-        PacerDeclaresselectedSampleRate.averagerightstepwork = 0
-        PacerDeclaresselectedSampleRate.averagerightsteppower = 0
+        PacerDeclares.rightcount = 0
+        PacerDeclares.averagerightsteplength = 0
+        PacerDeclares.averagerightsteprate = 0
+        PacerDeclares.averagerightstephforce = 0
+        PacerDeclares.averagerightstepvforce = 0
+        PacerDeclares.averagerightstepwork = 0
+        PacerDeclares.averagerightsteppower = 0
 
-        PacerDeclaresselectedSampleRate.leftcount = 0
-        PacerDeclaresselectedSampleRate.averageleftsteplength = 0
-        PacerDeclaresselectedSampleRate.averageleftsteprate = 0
-        PacerDeclaresselectedSampleRate.averageleftstephforce = 0
-        PacerDeclaresselectedSampleRate.averageleftstepvforce = 0
-        PacerDeclaresselectedSampleRate.averageleftstepwork = 0
-        PacerDeclaresselectedSampleRate.averageleftsteppower = 0
+        PacerDeclares.leftcount = 0
+        PacerDeclares.averageleftsteplength = 0
+        PacerDeclares.averageleftsteprate = 0
+        PacerDeclares.averageleftstephforce = 0
+        PacerDeclares.averageleftstepvforce = 0
+        PacerDeclares.averageleftstepwork = 0
+        PacerDeclares.averageleftsteppower = 0
 
-        PacerDeclaresselectedSampleRate.averageflighttime = 0
-        PacerDeclaresselectedSampleRate.averageleftflighttime = 0
-        PacerDeclaresselectedSampleRate.averagerightflighttime = 0
+        PacerDeclares.averageflighttime = 0
+        PacerDeclares.averageleftflighttime = 0
+        PacerDeclares.averagerightflighttime = 0
 
-        PacerDeclaresselectedSampleRate.averagecontacttime = 0
-        PacerDeclaresselectedSampleRate.averageleftcontacttime = 0
-        PacerDeclaresselectedSampleRate.averagerightcontacttime = 0
+        PacerDeclares.averagecontacttime = 0
+        PacerDeclares.averageleftcontacttime = 0
+        PacerDeclares.averagerightcontacttime = 0
 
 
-        For count = 1 To PacerDeclaresselectedSampleRate.stepcount
+        For count = 1 To PacerDeclares.stepcount
             ' Steps are assigned to the span by toe-off time, so a step whose contact began before
             ' graphstart still counts.
-            If PacerDeclaresselectedSampleRate.toeofftime(count) >= PacerDeclaresselectedSampleRate.graphstart And PacerDeclaresselectedSampleRate.toeofftime(count) <= PacerDeclaresselectedSampleRate.graphend Then
+            If PacerDeclares.toeofftime(count) >= PacerDeclares.graphstart And PacerDeclares.toeofftime(count) <= PacerDeclares.graphend Then
                 ' Any step not flagged as right is counted as left.
-                If PacerDeclaresselectedSampleRate.rightleg(count) Then
-                    PacerDeclaresselectedSampleRate.rightcount += 1
-                    PacerDeclaresselectedSampleRate.averagerightsteplength += PacerDeclaresselectedSampleRate.steplength(count)
-                    PacerDeclaresselectedSampleRate.averagerightsteprate += PacerDeclaresselectedSampleRate.steprate(count)
-                    PacerDeclaresselectedSampleRate.averagerightstephforce += PacerDeclaresselectedSampleRate.stepavghforce(count)
-                    PacerDeclaresselectedSampleRate.averagerightstepvforce += PacerDeclaresselectedSampleRate.stepavgvforce(count)
-                    PacerDeclaresselectedSampleRate.averagerightstepwork += PacerDeclaresselectedSampleRate.stepwork(count)
-                    PacerDeclaresselectedSampleRate.averagerightsteppower += PacerDeclaresselectedSampleRate.stepavgpower(count)
-                    PacerDeclaresselectedSampleRate.averagerightcontacttime += PacerDeclaresselectedSampleRate.contacttime(count)
-                    PacerDeclaresselectedSampleRate.averagerightflighttime += PacerDeclaresselectedSampleRate.flighttime(count)
+                If PacerDeclares.rightleg(count) Then
+                    PacerDeclares.rightcount += 1
+                    PacerDeclares.averagerightsteplength += PacerDeclares.steplength(count)
+                    PacerDeclares.averagerightsteprate += PacerDeclares.steprate(count)
+                    PacerDeclares.averagerightstephforce += PacerDeclares.stepavghforce(count)
+                    PacerDeclares.averagerightstepvforce += PacerDeclares.stepavgvforce(count)
+                    PacerDeclares.averagerightstepwork += PacerDeclares.stepwork(count)
+                    PacerDeclares.averagerightsteppower += PacerDeclares.stepavgpower(count)
+                    PacerDeclares.averagerightcontacttime += PacerDeclares.contacttime(count)
+                    PacerDeclares.averagerightflighttime += PacerDeclares.flighttime(count)
                 Else
-                    PacerDeclaresselectedSampleRate.leftcount += 1
-                    PacerDeclaresselectedSampleRate.averageleftsteplength += PacerDeclaresselectedSampleRate.steplength(count)
-                    PacerDeclaresselectedSampleRate.averageleftsteprate += PacerDeclaresselectedSampleRate.steprate(count)
-                    PacerDeclaresselectedSampleRate.averageleftstephforce += PacerDeclaresselectedSampleRate.stepavghforce(count)
-                    PacerDeclaresselectedSampleRate.averageleftstepvforce += PacerDeclaresselectedSampleRate.stepavgvforce(count)
-                    PacerDeclaresselectedSampleRate.averageleftstepwork += PacerDeclaresselectedSampleRate.stepwork(count)
-                    PacerDeclaresselectedSampleRate.averageleftsteppower += PacerDeclaresselectedSampleRate.stepavgpower(count)
-                    PacerDeclaresselectedSampleRate.averageleftcontacttime += PacerDeclaresselectedSampleRate.contacttime(count)
-                    PacerDeclaresselectedSampleRate.averageleftflighttime += PacerDeclaresselectedSampleRate.flighttime(count)
+                    PacerDeclares.leftcount += 1
+                    PacerDeclares.averageleftsteplength += PacerDeclares.steplength(count)
+                    PacerDeclares.averageleftsteprate += PacerDeclares.steprate(count)
+                    PacerDeclares.averageleftstephforce += PacerDeclares.stepavghforce(count)
+                    PacerDeclares.averageleftstepvforce += PacerDeclares.stepavgvforce(count)
+                    PacerDeclares.averageleftstepwork += PacerDeclares.stepwork(count)
+                    PacerDeclares.averageleftsteppower += PacerDeclares.stepavgpower(count)
+                    PacerDeclares.averageleftcontacttime += PacerDeclares.contacttime(count)
+                    PacerDeclares.averageleftflighttime += PacerDeclares.flighttime(count)
                 End If
             End If
         Next
         ' The per-leg sums are turned into means over each leg's own step count.
-        PacerDeclaresselectedSampleRate.averagerightsteplength /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightstephforce /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightstepvforce /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightstepwork /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightsteppower /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightsteprate /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightcontacttime /= PacerDeclaresselectedSampleRate.rightcount
-        PacerDeclaresselectedSampleRate.averagerightflighttime /= PacerDeclaresselectedSampleRate.rightcount
+        PacerDeclares.averagerightsteplength /= PacerDeclares.rightcount
+        PacerDeclares.averagerightstephforce /= PacerDeclares.rightcount
+        PacerDeclares.averagerightstepvforce /= PacerDeclares.rightcount
+        PacerDeclares.averagerightstepwork /= PacerDeclares.rightcount
+        PacerDeclares.averagerightsteppower /= PacerDeclares.rightcount
+        PacerDeclares.averagerightsteprate /= PacerDeclares.rightcount
+        PacerDeclares.averagerightcontacttime /= PacerDeclares.rightcount
+        PacerDeclares.averagerightflighttime /= PacerDeclares.rightcount
 
-        PacerDeclaresselectedSampleRate.averageleftsteplength /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftsteprate /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftstephforce /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftstepvforce /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftstepwork /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftsteppower /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftcontacttime /= PacerDeclaresselectedSampleRate.leftcount
-        PacerDeclaresselectedSampleRate.averageleftflighttime /= PacerDeclaresselectedSampleRate.leftcount
+        PacerDeclares.averageleftsteplength /= PacerDeclares.leftcount
+        PacerDeclares.averageleftsteprate /= PacerDeclares.leftcount
+        PacerDeclares.averageleftstephforce /= PacerDeclares.leftcount
+        PacerDeclares.averageleftstepvforce /= PacerDeclares.leftcount
+        PacerDeclares.averageleftstepwork /= PacerDeclares.leftcount
+        PacerDeclares.averageleftsteppower /= PacerDeclares.leftcount
+        PacerDeclares.averageleftcontacttime /= PacerDeclares.leftcount
+        PacerDeclares.averageleftflighttime /= PacerDeclares.leftcount
 
         ' Each ratio is left over right, so 1.000 means both legs are equal.
-        PacerDeclaresselectedSampleRate.steplengthratio = PacerDeclaresselectedSampleRate.averageleftsteplength / PacerDeclaresselectedSampleRate.averagerightsteplength
-        PacerDeclaresselectedSampleRate.stephforceratio = PacerDeclaresselectedSampleRate.averageleftstephforce / PacerDeclaresselectedSampleRate.averagerightstephforce
-        PacerDeclaresselectedSampleRate.stepvforceratio = PacerDeclaresselectedSampleRate.averageleftstepvforce / PacerDeclaresselectedSampleRate.averagerightstepvforce
-        PacerDeclaresselectedSampleRate.stepworkratio = PacerDeclaresselectedSampleRate.averageleftstepwork / PacerDeclaresselectedSampleRate.averagerightstepwork
-        PacerDeclaresselectedSampleRate.steppowerratio = PacerDeclaresselectedSampleRate.averageleftsteppower / PacerDeclaresselectedSampleRate.averagerightsteppower
+        PacerDeclares.steplengthratio = PacerDeclares.averageleftsteplength / PacerDeclares.averagerightsteplength
+        PacerDeclares.stephforceratio = PacerDeclares.averageleftstephforce / PacerDeclares.averagerightstephforce
+        PacerDeclares.stepvforceratio = PacerDeclares.averageleftstepvforce / PacerDeclares.averagerightstepvforce
+        PacerDeclares.stepworkratio = PacerDeclares.averageleftstepwork / PacerDeclares.averagerightstepwork
+        PacerDeclares.steppowerratio = PacerDeclares.averageleftsteppower / PacerDeclares.averagerightsteppower
         ' Taking reciprocals turns rates into step periods, so this equals the right rate over the
         ' left rate. For example, left 2.0 Hz and right 2.5 Hz give 0.5 / 0.4 = 1.25.
-        PacerDeclaresselectedSampleRate.steprateratio = (1 / PacerDeclaresselectedSampleRate.averageleftsteprate) / (1 / PacerDeclaresselectedSampleRate.averagerightsteprate)
-        PacerDeclaresselectedSampleRate.flightratio = PacerDeclaresselectedSampleRate.averageleftflighttime / PacerDeclaresselectedSampleRate.averagerightflighttime
-        PacerDeclaresselectedSampleRate.contactratio = PacerDeclaresselectedSampleRate.averageleftcontacttime / PacerDeclaresselectedSampleRate.averagerightcontacttime
+        PacerDeclares.steprateratio = (1 / PacerDeclares.averageleftsteprate) / (1 / PacerDeclares.averagerightsteprate)
+        PacerDeclares.flightratio = PacerDeclares.averageleftflighttime / PacerDeclares.averagerightflighttime
+        PacerDeclares.contactratio = PacerDeclares.averageleftcontacttime / PacerDeclares.averagerightcontacttime
         Dim symmetryindex As Single
 
         'treadmill
-        If PacerDeclaresselectedSampleRate.treadmilltype = 1 Then
+        If PacerDeclares.treadmilltype = 1 Then
             ' Type 1 averages six ratios. Flight and contact ratios are reported but are not part
             ' of the index. For example, ratios of 1.02, 0.98, 1.00, 1.04, 0.96 and 1.00 give
             ' 1.000.
-            symmetryindex = PacerDeclaresselectedSampleRate.steplengthratio + PacerDeclaresselectedSampleRate.stephforceratio + PacerDeclaresselectedSampleRate.stepvforceratio + PacerDeclaresselectedSampleRate.stepworkratio + PacerDeclaresselectedSampleRate.steppowerratio + PacerDeclaresselectedSampleRate.steprateratio
+            symmetryindex = PacerDeclares.steplengthratio + PacerDeclares.stephforceratio + PacerDeclares.stepvforceratio + PacerDeclares.stepworkratio + PacerDeclares.steppowerratio + PacerDeclares.steprateratio
             symmetryindex /= 6
         End If
 
         'static
-        If PacerDeclaresselectedSampleRate.treadmilltype = 2 Then
+        If PacerDeclares.treadmilltype = 2 Then
             ' Type 2 uses only the force and power ratios. Any other type leaves the index at 0,
             ' the default for a Single.
-            symmetryindex = PacerDeclaresselectedSampleRate.stephforceratio + PacerDeclaresselectedSampleRate.stepvforceratio + PacerDeclaresselectedSampleRate.steppowerratio
+            symmetryindex = PacerDeclares.stephforceratio + PacerDeclares.stepvforceratio + PacerDeclares.steppowerratio
             symmetryindex /= 3
         End If
 
@@ -251,25 +251,25 @@ Partial Friend Class MainForm
         ' recorded.
         splitcount = splitinterval - 1
 
-        PacerDeclaresselectedSampleRate.avgvelocity /= tmpcount
-        PacerDeclaresselectedSampleRate.avgpower /= tmpcount
-        PacerDeclaresselectedSampleRate.avghforce /= tmpcount
-        PacerDeclaresselectedSampleRate.avgvforce /= tmpcount
+        PacerDeclares.avgvelocity /= tmpcount
+        PacerDeclares.avgpower /= tmpcount
+        PacerDeclares.avghforce /= tmpcount
+        PacerDeclares.avgvforce /= tmpcount
 
         ' This is the distance covered within the span only, not from the start of the recording.
-        PacerDeclaresselectedSampleRate.totaldistance = distanceend - distancestart
-        PacerDeclaresselectedSampleRate.totaltime = PacerDeclaresselectedSampleRate.graphend - PacerDeclaresselectedSampleRate.graphstart
+        PacerDeclares.totaldistance = distanceend - distancestart
+        PacerDeclares.totaltime = PacerDeclares.graphend - PacerDeclares.graphstart
 
 
         ' Str puts a leading space before a positive number, which appears after "Bodyweight: ".
         Report = "Performance Report" & vbCrLf & "ID: " & Athlete(CurrentAthlete).PlayerID & " " & vbCrLf & "Name: " & Athlete(CurrentAthlete).Firstname & " " & Athlete(CurrentAthlete).Surname & vbCrLf & "Bodyweight: " & Microsoft.VisualBasic.Str(Athlete(CurrentAthlete).Bodymass) & vbCrLf & System.DateTime.Now & vbCrLf
-        Report &= "Period = " & Format(PacerDeclaresselectedSampleRate.graphstart, "0.00") & " to " & Format(PacerDeclaresselectedSampleRate.graphend, "0.00") & " seconds." & vbCrLf
-        Report &= "Total distance = " & Format(PacerDeclaresselectedSampleRate.totaldistance, "0.0") & " " & PacerDeclaresselectedSampleRate.distanceunits & " in a time of " & Format(PacerDeclaresselectedSampleRate.totaltime, "0.00") & " seconds" & vbCrLf & vbCrLf
+        Report &= "Period = " & Format(PacerDeclares.graphstart, "0.00") & " to " & Format(PacerDeclares.graphend, "0.00") & " seconds." & vbCrLf
+        Report &= "Total distance = " & Format(PacerDeclares.totaldistance, "0.0") & " " & PacerDeclares.distanceunits & " in a time of " & Format(PacerDeclares.totaltime, "0.00") & " seconds" & vbCrLf & vbCrLf
         Report &= "             " & vbTab & "Avg" & vbTab & vbTab & "Peak" & vbTab & vbTab & "Time of Peak" & vbCrLf
-        Report &= "Velocity " & vbTab & Format(PacerDeclaresselectedSampleRate.avgvelocity, "0.0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.peakvelocity, "0.0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.tmpkvelocity, "0.0") & vbCrLf
-        Report &= "Power    " & vbTab & Format(PacerDeclaresselectedSampleRate.avgpower, "0.") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.peakpower, "0.") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.tmpkpower, "0.00") & vbCrLf
-        Report &= "HForce   " & vbTab & Format(PacerDeclaresselectedSampleRate.avghforce, "0.") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.peakhforce, "0.") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.tmpkhforce, "0.00") & vbCrLf
-        Report &= "VForce   " & vbTab & Format(PacerDeclaresselectedSampleRate.avgvforce, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.peakvforce, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.tmpkvforce, "0.00") & vbCrLf
+        Report &= "Velocity " & vbTab & Format(PacerDeclares.avgvelocity, "0.0") & vbTab & vbTab & Format(PacerDeclares.peakvelocity, "0.0") & vbTab & vbTab & Format(PacerDeclares.tmpkvelocity, "0.0") & vbCrLf
+        Report &= "Power    " & vbTab & Format(PacerDeclares.avgpower, "0.") & vbTab & vbTab & Format(PacerDeclares.peakpower, "0.") & vbTab & vbTab & Format(PacerDeclares.tmpkpower, "0.00") & vbCrLf
+        Report &= "HForce   " & vbTab & Format(PacerDeclares.avghforce, "0.") & vbTab & vbTab & Format(PacerDeclares.peakhforce, "0.") & vbTab & vbTab & Format(PacerDeclares.tmpkhforce, "0.00") & vbCrLf
+        Report &= "VForce   " & vbTab & Format(PacerDeclares.avgvforce, "0") & vbTab & vbTab & Format(PacerDeclares.peakvforce, "0") & vbTab & vbTab & Format(PacerDeclares.tmpkvforce, "0.00") & vbCrLf
         Report &= vbCrLf & "Velocity Profile" & vbCrLf
         Report &= "time" & vbTab & "speed" & vbTab & vbTab & "perc" & vbCrLf
 
@@ -278,37 +278,37 @@ Partial Friend Class MainForm
                 ' Speed at each mark is shown as a percentage of the span's peak; for example, 8.0
                 ' against a peak of 10.0 gives 80.0%. A slot left at 0, such as a mark the span
                 ' never reaches, is skipped.
-                Report &= Format(count * 10, "0") & vbTab & Format(velprofile(count), "0.00") & vbTab & vbTab & Format((velprofile(count) / PacerDeclaresselectedSampleRate.peakvelocity) * 100, "0.0") & "%" & vbCrLf
+                Report &= Format(count * 10, "0") & vbTab & Format(velprofile(count), "0.00") & vbTab & vbTab & Format((velprofile(count) / PacerDeclares.peakvelocity) * 100, "0.0") & "%" & vbCrLf
             End If
         Next
         Report &= vbCrLf & "Gait Parameters" & vbCrLf
-        Report &= "Total number of steps = " & Format(PacerDeclaresselectedSampleRate.leftcount + PacerDeclaresselectedSampleRate.rightcount, "0") & " consisting of " & Microsoft.VisualBasic.Str(PacerDeclaresselectedSampleRate.leftcount) & " left and " & Microsoft.VisualBasic.Str(PacerDeclaresselectedSampleRate.rightcount) & " right" & vbCrLf
+        Report &= "Total number of steps = " & Format(PacerDeclares.leftcount + PacerDeclares.rightcount, "0") & " consisting of " & Microsoft.VisualBasic.Str(PacerDeclares.leftcount) & " left and " & Microsoft.VisualBasic.Str(PacerDeclares.rightcount) & " right" & vbCrLf
         Report &= "Parameter   " & vbTab & vbTab & "Avg" & vbTab & vbTab & "Left" & vbTab & vbTab & "Right" & vbTab & vbTab & "Ratio" & vbCrLf
         ' The Avg column is the plain mean of the left and right means, so it is not weighted by
         ' how many steps each leg had.
-        Report &= "rate (Hz)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averageleftsteprate + PacerDeclaresselectedSampleRate.averagerightsteprate) / 2), "0.00") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftsteprate, "0.00") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightsteprate, "0.00") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.steprateratio, "0.000") & vbCrLf
-        Report &= "length (m)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averageleftsteplength + PacerDeclaresselectedSampleRate.averagerightsteplength) / 2), "0.00") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftsteplength, "0.00") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightsteplength, "0.00") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.steplengthratio, "0.000") & vbCrLf
-        Report &= "hforce (N)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averagerightstephforce + PacerDeclaresselectedSampleRate.averageleftstephforce) / 2), "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftstephforce, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightstephforce, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.stephforceratio, "0.000") & vbCrLf
-        Report &= "vforce (N)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averagerightstepvforce + PacerDeclaresselectedSampleRate.averageleftstepvforce) / 2), "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftstepvforce, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightstepvforce, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.stepvforceratio, "0.000") & vbCrLf
+        Report &= "rate (Hz)" & vbTab & vbTab & Format(((PacerDeclares.averageleftsteprate + PacerDeclares.averagerightsteprate) / 2), "0.00") & vbTab & vbTab & Format(PacerDeclares.averageleftsteprate, "0.00") & vbTab & vbTab & Format(PacerDeclares.averagerightsteprate, "0.00") & vbTab & vbTab & Format(PacerDeclares.steprateratio, "0.000") & vbCrLf
+        Report &= "length (m)" & vbTab & vbTab & Format(((PacerDeclares.averageleftsteplength + PacerDeclares.averagerightsteplength) / 2), "0.00") & vbTab & vbTab & Format(PacerDeclares.averageleftsteplength, "0.00") & vbTab & vbTab & Format(PacerDeclares.averagerightsteplength, "0.00") & vbTab & vbTab & Format(PacerDeclares.steplengthratio, "0.000") & vbCrLf
+        Report &= "hforce (N)" & vbTab & vbTab & Format(((PacerDeclares.averagerightstephforce + PacerDeclares.averageleftstephforce) / 2), "0") & vbTab & vbTab & Format(PacerDeclares.averageleftstephforce, "0") & vbTab & vbTab & Format(PacerDeclares.averagerightstephforce, "0") & vbTab & vbTab & Format(PacerDeclares.stephforceratio, "0.000") & vbCrLf
+        Report &= "vforce (N)" & vbTab & vbTab & Format(((PacerDeclares.averagerightstepvforce + PacerDeclares.averageleftstepvforce) / 2), "0") & vbTab & vbTab & Format(PacerDeclares.averageleftstepvforce, "0") & vbTab & vbTab & Format(PacerDeclares.averagerightstepvforce, "0") & vbTab & vbTab & Format(PacerDeclares.stepvforceratio, "0.000") & vbCrLf
         ' Flight and contact times are held in seconds and shown in milliseconds.
-        Report &= "flight (ms)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averagerightflighttime + PacerDeclaresselectedSampleRate.averageleftflighttime) / 2) * 1000, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftflighttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightflighttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.flightratio, "0.000") & vbCrLf
-        Report &= "contact (ms)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averagerightcontacttime + PacerDeclaresselectedSampleRate.averageleftcontacttime) / 2) * 1000, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftcontacttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightcontacttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.contactratio, "0.000") & vbCrLf
+        Report &= "flight (ms)" & vbTab & vbTab & Format(((PacerDeclares.averagerightflighttime + PacerDeclares.averageleftflighttime) / 2) * 1000, "0") & vbTab & vbTab & Format(PacerDeclares.averageleftflighttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclares.averagerightflighttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclares.flightratio, "0.000") & vbCrLf
+        Report &= "contact (ms)" & vbTab & vbTab & Format(((PacerDeclares.averagerightcontacttime + PacerDeclares.averageleftcontacttime) / 2) * 1000, "0") & vbTab & vbTab & Format(PacerDeclares.averageleftcontacttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclares.averagerightcontacttime * 1000, "0") & vbTab & vbTab & Format(PacerDeclares.contactratio, "0.000") & vbCrLf
 
         ' The work row appears only for type 1, the same type whose symmetry index includes the
         ' work ratio.
-        If PacerDeclaresselectedSampleRate.treadmilltype = 1 Then
-            Report &= "work (j)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averagerightstepwork + PacerDeclaresselectedSampleRate.averageleftstepwork) / 2), "0.0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftstepwork, "0.0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightstepwork, "0.0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.stepworkratio, "0.000") & vbCrLf
+        If PacerDeclares.treadmilltype = 1 Then
+            Report &= "work (j)" & vbTab & vbTab & Format(((PacerDeclares.averagerightstepwork + PacerDeclares.averageleftstepwork) / 2), "0.0") & vbTab & vbTab & Format(PacerDeclares.averageleftstepwork, "0.0") & vbTab & vbTab & Format(PacerDeclares.averagerightstepwork, "0.0") & vbTab & vbTab & Format(PacerDeclares.stepworkratio, "0.000") & vbCrLf
         End If
         ' The symmetry line is printed for every type. It shows 0.000 when the type is neither 1
         ' nor 2.
-        Report &= "power (W)" & vbTab & vbTab & Format(((PacerDeclaresselectedSampleRate.averagerightsteppower + PacerDeclaresselectedSampleRate.averageleftsteppower) / 2), "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averageleftsteppower, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.averagerightsteppower, "0") & vbTab & vbTab & Format(PacerDeclaresselectedSampleRate.steppowerratio, "0.000") & vbCrLf
+        Report &= "power (W)" & vbTab & vbTab & Format(((PacerDeclares.averagerightsteppower + PacerDeclares.averageleftsteppower) / 2), "0") & vbTab & vbTab & Format(PacerDeclares.averageleftsteppower, "0") & vbTab & vbTab & Format(PacerDeclares.averagerightsteppower, "0") & vbTab & vbTab & Format(PacerDeclares.steppowerratio, "0.000") & vbCrLf
         Report &= "SYMMETRY INDEX = " & Format(symmetryindex, "0.000") & vbCrLf
 
         count = 1
         splitinterval = firstsplit
         Report &= vbCrLf & "Split Times" & vbCrLf & "dist" & vbTab & "time" & vbCrLf
         While splitinterval <= splitcount
-            Report &= Format(splitinterval * PacerDeclaresselectedSampleRate.splitdistance, "0") & vbTab & Format(splittimes(splitinterval), "0.00") & vbCrLf
+            Report &= Format(splitinterval * PacerDeclares.splitdistance, "0") & vbTab & Format(splittimes(splitinterval), "0.00") & vbCrLf
             splitinterval += 1
 
         End While

@@ -32,50 +32,50 @@ Partial Friend Class MainForm
             Me.ListBoxSampleRate.SelectedIndex = f
             ' FindString matches by prefix and takes the first item that starts with the text,
             ' unlike the exact match used for the sample rate.
-            f = Me.ListBoxVFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.velocityfiltercutoff))
+            f = Me.ListBoxVFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclares.velocityfiltercutoff))
             Me.ListBoxVFilterCutoff.SelectedIndex = f
-            f = Me.ListBoxDFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.distancefiltercutoff))
+            f = Me.ListBoxDFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclares.distancefiltercutoff))
             Me.ListBoxDFilterCutoff.SelectedIndex = f
-            f = Me.ListBoxVForceFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.vforcefiltercutoff))
+            f = Me.ListBoxVForceFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclares.vforcefiltercutoff))
             Me.ListBoxVForceFilterCutoff.SelectedIndex = f
-            f = Me.ListBoxAccFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.accelerationfiltercutoff))
+            f = Me.ListBoxAccFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclares.accelerationfiltercutoff))
             Me.ListBoxAccFilterCutoff.SelectedIndex = f
-            f = Me.ListBoxHForceFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.hforcefiltercutoff))
+            f = Me.ListBoxHForceFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclares.hforcefiltercutoff))
             Me.ListBoxHForceFilterCutoff.SelectedIndex = f
-            f = Me.ListBoxCOPFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclaresselectedSampleRate.COPfiltercutoff))
+            f = Me.ListBoxCOPFilterCutoff.FindString(NumberToStringLeadZero(PacerDeclares.COPfiltercutoff))
             Me.ListBoxCOPFilterCutoff.SelectedIndex = f
-            f = Me.ListBoxDistanceUnits.FindStringExact(PacerDeclaresselectedSampleRate.distanceunits)
+            f = Me.ListBoxDistanceUnits.FindStringExact(PacerDeclares.distanceunits)
             Me.ListBoxDistanceUnits.SelectedIndex = f
-            f = Me.ListBoxSpeedUnits.FindStringExact(PacerDeclaresselectedSampleRate.speedunits)
+            f = Me.ListBoxSpeedUnits.FindStringExact(PacerDeclares.speedunits)
             Me.ListBoxSpeedUnits.SelectedIndex = f
-            f = Me.ListBoxForceUnits.FindStringExact(PacerDeclaresselectedSampleRate.forceunits)
+            f = Me.ListBoxForceUnits.FindStringExact(PacerDeclares.forceunits)
             Me.ListBoxForceUnits.SelectedIndex = f
-            f = Me.ListBoxWorkUnits.FindStringExact(PacerDeclaresselectedSampleRate.workunits)
+            f = Me.ListBoxWorkUnits.FindStringExact(PacerDeclares.workunits)
             Me.ListBoxWorkUnits.SelectedIndex = f
-            f = Me.ListBoxPowerUnits.FindStringExact(PacerDeclaresselectedSampleRate.powerunits)
+            f = Me.ListBoxPowerUnits.FindStringExact(PacerDeclares.powerunits)
             Me.ListBoxPowerUnits.SelectedIndex = f
-            f = Me.ListBoxSplitTimeDistance.FindStringExact(PacerDeclaresselectedSampleRate.splitdistance)
+            f = Me.ListBoxSplitTimeDistance.FindStringExact(PacerDeclares.splitdistance)
             Me.ListBoxSplitTimeDistance.SelectedIndex = f
 
             ' The boxes' TextChanged handlers read these back with Val, which takes only a period.
-            Me.TextBoxDistanceCalibration.Text = PacerDeclaresselectedSampleRate.distancecalibration.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.TextBoxHForceOffset.Text = PacerDeclaresselectedSampleRate.hforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.TextBoxVForceOffset.Text = PacerDeclaresselectedSampleRate.vforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.TextBoxHForceCalFactor.Text = PacerDeclaresselectedSampleRate.hforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.TextBoxVForceCalFactor.Text = PacerDeclaresselectedSampleRate.vforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.TextBoxCurve3Friction.Text = PacerDeclaresselectedSampleRate.friction.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.TextBoxCurve3Inertia.Text = PacerDeclaresselectedSampleRate.totalinertia.ToString(System.Globalization.CultureInfo.InvariantCulture)
-            Me.CheckBoxCountInStage.Checked = PacerDeclaresselectedSampleRate.countinstage
+            Me.TextBoxDistanceCalibration.Text = PacerDeclares.distancecalibration.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxHForceOffset.Text = PacerDeclares.hforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxVForceOffset.Text = PacerDeclares.vforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxHForceCalFactor.Text = PacerDeclares.hforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxVForceCalFactor.Text = PacerDeclares.vforcecal.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxCurve3Friction.Text = PacerDeclares.friction.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.TextBoxCurve3Inertia.Text = PacerDeclares.totalinertia.ToString(System.Globalization.CultureInfo.InvariantCulture)
+            Me.CheckBoxCountInStage.Checked = PacerDeclares.countinstage
             ' Any unit name other than "Newtons" selects pounds.
-            If PacerDeclaresselectedSampleRate.forceunits = "Newtons" Then
+            If PacerDeclares.forceunits = "Newtons" Then
                 Me.RadioButtonNUnits.Checked = True
             Else
                 Me.RadioButtonPoundsUnits.Checked = True
             End If
 
             ' A type other than 1 or 2 leaves both radio buttons as they were.
-            If PacerDeclaresselectedSampleRate.treadmilltype = 1 Then Me.RadioButtonForceTreadmill.Checked = True
-            If PacerDeclaresselectedSampleRate.treadmilltype = 2 Then Me.RadioButtoncurve3.Checked = True
+            If PacerDeclares.treadmilltype = 1 Then Me.RadioButtonForceTreadmill.Checked = True
+            If PacerDeclares.treadmilltype = 2 Then Me.RadioButtoncurve3.Checked = True
         Catch ex As Exception
             ' Fields set before the failure keep their new values, and the rest are skipped.
             MsgBox("Error loading settings into the forms." & vbCrLf & ex.ToString)
@@ -88,7 +88,7 @@ Partial Friend Class MainForm
         ' velocity cutoff is checked here.
         ' A data file's rate missing from the list clears the selection: that is not a rate of 0.
         If Me.ListBoxSampleRate.SelectedIndex < 0 Then Exit Sub
-        If Val(Me.ListBoxSampleRate.SelectedItem) / 2 < PacerDeclaresselectedSampleRate.velocityfiltercutoff Then
+        If Val(Me.ListBoxSampleRate.SelectedItem) / 2 < PacerDeclares.velocityfiltercutoff Then
             MsgBox("Filter cutoff frequency must be less than half the sample rate or set to zero to turn OFF filter", MsgBoxStyle.Critical, "Set lower cutoff frequency or higher sample rate")
             ' On refusal the list still shows the new rate, but the stored rate and the saved
             ' settings keep the old one.

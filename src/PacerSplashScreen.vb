@@ -10,10 +10,10 @@ Public NotInheritable Class PacerSplashScreen
         ApplicationTitle.Text = My.Application.Info.Title
 
         'Copyright info
-        Version.Text = "Version: " & PacerDeclaresselectedSampleRate.VersionText
+        Version.Text = "Version: " & PacerDeclares.VersionText
         ' The long date format follows the current culture, so wording differs between machines.
-        LabelBuildDate.Text = "Build date: " & FormatDateTime(PacerDeclaresselectedSampleRate.builddate, vbLongDate)
-        Copyright.Text = PacerDeclaresselectedSampleRate.CopyrightText
+        LabelBuildDate.Text = "Build date: " & FormatDateTime(PacerDeclares.builddate, vbLongDate)
+        Copyright.Text = PacerDeclares.CopyrightText
 
     End Sub
 

@@ -5,7 +5,7 @@ Public Class RealTimeGait
 	' The steps whose index AVGSymmetry sums: those since the window opened or the index was reset.
 	Private symmetrysteps As Integer
 	Private Sub TimerRTGait_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerRTGait.Tick
-		If PacerDeclaresselectedSampleRate.RTWalk Then
+		If PacerDeclares.RTWalk Then
 			LabelWalkOrRun.Text = "WALK"
 			LabelWalkOrRun.BackColor = Color.Yellow
 		Else
@@ -13,7 +13,7 @@ Public Class RealTimeGait
 			LabelWalkOrRun.BackColor = Color.Green
 		End If
 
-		If PacerDeclaresselectedSampleRate.flight Then
+		If PacerDeclares.flight Then
 			LabelFlight.Text = "FLIGHT"
 			LabelFlight.BackColor = Color.Green
 		Else
@@ -21,15 +21,15 @@ Public Class RealTimeGait
 			LabelFlight.BackColor = Color.Red
 		End If
 		' Double support overrides the flight or stance text set above.
-		If PacerDeclaresselectedSampleRate.doublesupport = True Then
+		If PacerDeclares.doublesupport = True Then
 			LabelFlight.Text = "DOUBLE"
 			LabelFlight.BackColor = Color.LightBlue
 		End If
-		LabelLeftSteps.Text = Format(PacerDeclaresselectedSampleRate.leftsteps, "0")
-		LabelRightSteps.Text = Format(PacerDeclaresselectedSampleRate.rightsteps, "0")
+		LabelLeftSteps.Text = Format(PacerDeclares.leftsteps, "0")
+		LabelRightSteps.Text = Format(PacerDeclares.rightsteps, "0")
 
 
-		totalsteps = PacerDeclaresselectedSampleRate.leftsteps + PacerDeclaresselectedSampleRate.rightsteps
+		totalsteps = PacerDeclares.leftsteps + PacerDeclares.rightsteps
 
 		' Work runs only when the step total changes, so the display holds steady between steps.
 		If totalsteps <> prevtotalsteps Then
@@ -39,8 +39,8 @@ Public Class RealTimeGait
 			' Every 10 left steps since the last restart, min/max and the axis go back to ±20.
 			' Zeroing stepsreset on Reset makes this fire on the next step once left steps reach
 			' 10.
-			If PacerDeclaresselectedSampleRate.leftsteps - stepsreset >= 10 Then
-				stepsreset = PacerDeclaresselectedSampleRate.leftsteps
+			If PacerDeclares.leftsteps - stepsreset >= 10 Then
+				stepsreset = PacerDeclares.leftsteps
 				RTMin = 0
 				RTMax = 0
 				TChart1.Axes.Bottom.SetMinMax(-20, 20)
@@ -49,25 +49,25 @@ Public Class RealTimeGait
 			' The checks below run from one box up to all four, and each match overwrites the last,
 			' so the line naming every checked box sets the index to their mean. With no box checked,
 			' the previous index is kept.
-			If CheckBoxCT.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTContactTimePerc
-			If CheckBoxFT.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTFlightTimePerc
-			If CheckBoxVF.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTVForcePerc
-			If CheckBoxSL.Checked = True Then RTSymmetryIndex = PacerDeclaresselectedSampleRate.RTStrideLengthPerc
+			If CheckBoxCT.Checked = True Then RTSymmetryIndex = PacerDeclares.RTContactTimePerc
+			If CheckBoxFT.Checked = True Then RTSymmetryIndex = PacerDeclares.RTFlightTimePerc
+			If CheckBoxVF.Checked = True Then RTSymmetryIndex = PacerDeclares.RTVForcePerc
+			If CheckBoxSL.Checked = True Then RTSymmetryIndex = PacerDeclares.RTStrideLengthPerc
 
-			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc) / 2
-			If CheckBoxCT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 2
-			If CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 2
-			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 2
-			If CheckBoxSL.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc) / 2
-			If CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 2
+			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTFlightTimePerc) / 2
+			If CheckBoxCT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTVForcePerc) / 2
+			If CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTStrideLengthPerc) / 2
+			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTFlightTimePerc + PacerDeclares.RTVForcePerc) / 2
+			If CheckBoxSL.Checked = True And CheckBoxFT.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTStrideLengthPerc + PacerDeclares.RTFlightTimePerc) / 2
+			If CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTVForcePerc + PacerDeclares.RTStrideLengthPerc) / 2
 
-			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
-			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 3
-			If CheckBoxCT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 3
-			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
-			If CheckBoxVF.Checked = True And CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTStrideLengthPerc + PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc) / 3
+			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxVF.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTFlightTimePerc + PacerDeclares.RTVForcePerc) / 3
+			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTFlightTimePerc + PacerDeclares.RTStrideLengthPerc) / 3
+			If CheckBoxCT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTVForcePerc + PacerDeclares.RTStrideLengthPerc) / 3
+			If CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTStrideLengthPerc + PacerDeclares.RTFlightTimePerc + PacerDeclares.RTVForcePerc) / 3
+			If CheckBoxVF.Checked = True And CheckBoxCT.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTStrideLengthPerc + PacerDeclares.RTContactTimePerc + PacerDeclares.RTVForcePerc) / 3
 
-			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclaresselectedSampleRate.RTContactTimePerc + PacerDeclaresselectedSampleRate.RTFlightTimePerc + PacerDeclaresselectedSampleRate.RTVForcePerc + PacerDeclaresselectedSampleRate.RTStrideLengthPerc) / 4
+			If CheckBoxCT.Checked = True And CheckBoxFT.Checked = True And CheckBoxVF.Checked = True And CheckBoxSL.Checked = True Then RTSymmetryIndex = (PacerDeclares.RTContactTimePerc + PacerDeclares.RTFlightTimePerc + PacerDeclares.RTVForcePerc + PacerDeclares.RTStrideLengthPerc) / 4
 
 			' Out-of-range values fall back to the running average, which is the sum divided by
 			' the steps it sums.
@@ -90,11 +90,11 @@ Public Class RealTimeGait
 			AVGSymmetry = AVGSymmetry + RTSymmetryIndex
 			If symmetrysteps > 0 Then LabelAVGSymmetry.Text = Format(AVGSymmetry / symmetrysteps, "0.0")
 
-			LabelAvgStrideLength.Text = Format(PacerDeclaresselectedSampleRate.RTStrideLength, "0.00")
+			LabelAvgStrideLength.Text = Format(PacerDeclares.RTStrideLength, "0.00")
 
 			' A frequency outside (0, 50) is shown as NA.
-			If PacerDeclaresselectedSampleRate.RTStrideFrequency > 0 And PacerDeclaresselectedSampleRate.RTStrideFrequency < 50 Then
-				LabelAvgStrideFrequency.Text = Format(PacerDeclaresselectedSampleRate.RTStrideFrequency, "0.00")
+			If PacerDeclares.RTStrideFrequency > 0 And PacerDeclares.RTStrideFrequency < 50 Then
+				LabelAvgStrideFrequency.Text = Format(PacerDeclares.RTStrideFrequency, "0.00")
 			Else
 				LabelAvgStrideFrequency.Text = "NA"
 			End If

@@ -17,7 +17,7 @@ Public Class SettingsTests
     End Function
 
     Private Shared Function Setting(ByVal name As String) As FieldInfo
-        For Each m In {GetType(PublicStorage), GetType(PacerDeclaresselectedSampleRate)}
+        For Each m In {GetType(PublicStorage), GetType(PacerDeclares)}
             Dim f = m.GetField(name, BindingFlags.Public Or BindingFlags.Static Or BindingFlags.IgnoreCase)
             If f IsNot Nothing Then Return f
         Next
