@@ -12,12 +12,6 @@ Imports Microsoft.VisualBasic
 Imports Microsoft.VisualBasic.Devices
 Imports System.Globalization.CultureInfo
 
-Partial Class MainForm
-    Inherits System.Windows.Forms.Form
-
-    Private h As String
-End Class
-
 ''' <summary>
 ''' Shared state for the whole program. Arrays declared with upper bound N hold N + 1 elements,
 ''' indexed from 0.

@@ -1,8 +1,8 @@
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private d As Boolean
-    Private f As Boolean
+    Private oneSecondCueGiven As Boolean
+    Private twoSecondCueGiven As Boolean
 
     'main Timer_update sub
     ''' <summary>

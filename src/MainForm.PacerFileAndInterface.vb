@@ -5,8 +5,6 @@ Imports System.Threading
 Partial Class MainForm
 	Inherits System.Windows.Forms.Form
 
-    Private StateFlag1 As Boolean
-    Private StateFlag2 As Boolean
     Private Sub ButLoadPacer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButLoadPacer.Click
         'open a pacercourse file
         Dim FileName As String
@@ -201,9 +199,9 @@ Partial Class MainForm
         End If
     End Sub
     Private Sub USB_Read_Delay_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles USB_Read_Delay.Tick
-        Dim aa
-        aa = New XPVn_Support
-        aa.ServiceUSBReadDelay()    'do stuff at at USB read time
+        Dim TheDevice As Object
+        TheDevice = New XPVn_Support
+        TheDevice.ServiceUSBReadDelay()    'do stuff at at USB read time
     End Sub
     Private Sub USB_Read_Period_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles USB_Read_Period.Tick
         'check read buffer at predefined interval

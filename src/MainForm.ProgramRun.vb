@@ -13,7 +13,7 @@ Imports SourceGrid2
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private g As Boolean
+    Private threeSecondCueGiven As Boolean
     ' The stage whose start ProgramStatus has acted on; 0 before the first (ButtonStartProgram).
     Private programstage As Integer
 
@@ -77,9 +77,9 @@ Partial Friend Class MainForm
                     ' The load must lie within the spinner's Minimum and Maximum, or setting Value
                     ' throws.
                     NumericUpDownBrake.Value = CDec(PacerDeclares.Program(stage).load)
-                    d = False
-                    f = False
-                    g = False
+                    oneSecondCueGiven = False
+                    twoSecondCueGiven = False
+                    threeSecondCueGiven = False
                 End If
                 ' Every countdown cue restarts messagestart. Each message therefore stays up for
                 ' about 2 s after the most recent one.
@@ -97,9 +97,9 @@ Partial Friend Class MainForm
                 If PacerDeclares.countinstage Then
                     ' If one tick jumps past several thresholds, they all fire in that tick. That
                     ' gives two beeps and leaves "in 1" as the text shown.
-                    If timeLeft < 3 And Not g Then
+                    If timeLeft < 3 And Not threeSecondCueGiven Then
                         Beep()
-                        g = True
+                        threeSecondCueGiven = True
                         If CheckBoxVisualStageCue.Checked Then
                             LabelFlashMessage.Text = PacerDeclares.Program(stage + 1).instruction & " in 3"
                             LabelFlashMessage.Visible = True
@@ -111,9 +111,9 @@ Partial Friend Class MainForm
                         End If
                         PacerDeclares.messagestart = PacerFunctions.timeGetTime()
                     End If
-                    If timeLeft < 2 And Not f Then
+                    If timeLeft < 2 And Not twoSecondCueGiven Then
                         Beep()
-                        f = True
+                        twoSecondCueGiven = True
                         If CheckBoxVisualStageCue.Checked Then
                             LabelFlashMessage.Text = PacerDeclares.Program(stage + 1).instruction & " in 2"
                             LabelFlashMessage.Visible = True
@@ -125,11 +125,11 @@ Partial Friend Class MainForm
                         End If
                         PacerDeclares.messagestart = PacerFunctions.timeGetTime()
                     End If
-                    If timeLeft < 1 And Not d Then
+                    If timeLeft < 1 And Not oneSecondCueGiven Then
                         ' The folder and file name are joined directly, so soundfolder must end
                         ' with a path separator.
                         If CheckBoxSoundCues.Checked Then My.Computer.Audio.Play(PacerDeclares.soundfolder & PacerDeclares.Program(stage + 1).soundfile, AudioPlayMode.Background)
-                        d = True
+                        oneSecondCueGiven = True
                         If CheckBoxVisualStageCue.Checked Then
                             LabelFlashMessage.Text = PacerDeclares.Program(stage + 1).instruction & " in 1"
                             LabelFlashMessage.Visible = True

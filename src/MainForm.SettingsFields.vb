@@ -3,8 +3,6 @@ Imports System.IO.Ports
 Partial Friend Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Private stateFlag As Boolean
-
     Public Sub LoadSettingsIntoFields()
 
         ' These devices run at a fixed rate, which replaces the saved one before the list is

@@ -116,11 +116,11 @@ Partial Friend Class MainForm
                 FileClose(1)
                 Return ""
             End If
-            Dim pointer2 = line
+            Dim versionline = line
             pointer = 1
             ' The version checks are separate Ifs rather than ElseIf, and each version string
             ' matches only one branch.
-            If InStr(pointer2, "Version 1 datafile") Then
+            If InStr(versionline, "Version 1 datafile") Then
 
                 ' Versions 1 to 4 put the units on the fifth line of the file. Versions 5 and 6
                 ' put them on the seventh.
@@ -141,7 +141,7 @@ Partial Friend Class MainForm
                     pointer = pointer + 1
                 Loop Until EOF(1)
             End If
-            If InStr(pointer2, "Version 2 datafile") Then
+            If InStr(versionline, "Version 2 datafile") Then
                 line = LineInput(1)
                 line = LineInput(1)
                 line = LineInput(1)
@@ -163,7 +163,7 @@ Partial Friend Class MainForm
                 Loop Until EOF(1)
 
             End If
-            If InStr(pointer2, "Version 3 datafile") Then
+            If InStr(versionline, "Version 3 datafile") Then
 
                 line = LineInput(1)
                 line = LineInput(1)
@@ -184,7 +184,7 @@ Partial Friend Class MainForm
                 Loop Until EOF(1)
             End If
 
-            If InStr(pointer2, "Version 4 datafile") Then
+            If InStr(versionline, "Version 4 datafile") Then
 
                 line = LineInput(1)
                 line = LineInput(1)
@@ -209,7 +209,7 @@ Partial Friend Class MainForm
                 Loop Until EOF(1)
             End If
 
-            If InStr(pointer2, "Version 5 datafile") Then
+            If InStr(versionline, "Version 5 datafile") Then
 
                 line = LineInput(1)
                 line = LineInput(1)
@@ -238,7 +238,7 @@ Partial Friend Class MainForm
 
             End If
 
-            If InStr(pointer2, "Version 6 datafile") Then
+            If InStr(versionline, "Version 6 datafile") Then
 
                 line = LineInput(1)
                 line = LineInput(1)
@@ -282,7 +282,7 @@ Partial Friend Class MainForm
             FileClose(1)
             ' Versions 1 to 5 hold no raw columns: the values read are the raw data that a save
             ' writes.
-            If InStr(pointer2, "Version 6 datafile") = 0 Then
+            If InStr(versionline, "Version 6 datafile") = 0 Then
                 Array.Copy(distance, distanceraw, SampleCount + 1)
                 Array.Copy(hforce, hforceraw, SampleCount + 1)
                 Array.Copy(vforce, vforceraw, SampleCount + 1)
