@@ -1,4 +1,4 @@
-Imports Steema.Teechart.Drawing
+Imports Steema.TeeChart.Drawing
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Console

@@ -1,4 +1,4 @@
-Imports TeeChart
+Imports Steema.TeeChart
 Imports SourceGrid2
 Imports SourceGrid2.Cells.Real
 

@@ -2,12 +2,9 @@ Option Explicit On
 Option Strict Off
 
 Imports VB = Microsoft.VisualBasic
-Imports TEECHART.DrawModes
-Imports TEECHART.LegendStyles
 
 Imports System.Runtime.InteropServices
-Imports TEECHART.TeeConst
-Imports TEECHART
+Imports Steema.TeeChart
 Imports SourceGrid2
 
 Partial Friend Class MainForm

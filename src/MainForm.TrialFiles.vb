@@ -1,5 +1,5 @@
 Imports System.Security
-Imports TeeChart
+Imports Steema.TeeChart
 Imports System.IO
 Imports System.IO.Ports
 
