@@ -90,7 +90,7 @@ Partial Friend Class MainForm
         ' CalZero restores the box to unchecked and the target to "0.0".
         CheckBoxTimeEndPoint.Checked = True
         TextTimeTarget.Text = "1.0"
-        calmode = 1
+        calmode = zerohforce
         ' Only the offset is reset, not hforcecal. The new offset is therefore expressed in units
         ' of the current calibration factor.
         hforceoffset = 0
@@ -100,7 +100,7 @@ Partial Friend Class MainForm
     Private Sub ButtonZeroVForce_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonZeroVForce.Click
         CheckBoxTimeEndPoint.Checked = True
         TextTimeTarget.Text = "1.0"
-        calmode = 2
+        calmode = zerovforce
         vforceoffset = 0
         vforceoffset1 = 0
         vforceoffset2 = 0
@@ -113,7 +113,7 @@ Partial Friend Class MainForm
     Sub CalZero()
         Dim i As Integer
         Select Case calmode
-            Case 1
+            Case zerohforce
                 hforceoffset = 0
                 For i = 2 To SampleCount
                     hforceoffset = hforceoffset + hforce(i)
@@ -125,12 +125,12 @@ Partial Friend Class MainForm
                 hforceoffset = -hforceoffset / (SampleCount - 1) / forceconv / hforcecal
                 ' calmode returns to 0 so that a later call to CalZero changes no calibration
                 ' values and only appends a log line.
-                calmode = 0
+                calmode = datacollect
                 TextBoxHForceOffset.Text = hforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
 
-            Case 2
+            Case zerovforce
                 vforceoffset = 0
                 vforceoffset1 = 0
                 vforceoffset2 = 0
@@ -148,12 +148,12 @@ Partial Friend Class MainForm
                 vforceoffset2 = -vforceoffset2 / (SampleCount - 1) / forceconv / vforcecal
                 vforceoffset3 = -vforceoffset3 / (SampleCount - 1) / forceconv / vforcecal
                 vforceoffset4 = -vforceoffset4 / (SampleCount - 1) / forceconv / vforcecal
-                calmode = 0
+                calmode = datacollect
                 TextBoxVForceOffset.Text = vforceoffset.ToString(System.Globalization.CultureInfo.InvariantCulture)
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
 
-            Case 3
+            Case calhforce1
                 ADHForce1 = 0
                 For i = 2 To SampleCount
                     ADHForce1 = ADHForce1 + hforce(i)
@@ -161,41 +161,41 @@ Partial Friend Class MainForm
                 ' Unlike the zero cases, this mean is not negated. It is the raw reading for the
                 ' first known load and becomes one point of the two-point slope.
                 ADHForce1 = ADHForce1 / (SampleCount - 1) / forceconv / hforcecal
-                calmode = 0
+                calmode = datacollect
                 LabelADhForce1.Text = Format$(ADHForce1, "0.")
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
                 CalculateHForceSlope()
-            Case 4
+            Case calhforce2
                 ADHForce2 = 0
                 For i = 2 To SampleCount
                     ADHForce2 = ADHForce2 + hforce(i)
                 Next
                 ADHForce2 = ADHForce2 / (SampleCount - 1) / forceconv / hforcecal
-                calmode = 0
+                calmode = datacollect
                 LabelADHForce2.Text = Format$(ADHForce2, "0.")
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
                 CalculateHForceSlope()
 
-            Case 5
+            Case calvforce1
                 ADVForce1 = 0
                 For i = 2 To SampleCount
                     ADVForce1 = ADVForce1 + vforce(i)
                 Next
                 ADVForce1 = ADVForce1 / (SampleCount - 1) / forceconv / vforcecal
-                calmode = 0
+                calmode = datacollect
                 LabelADVForce1.Text = Format$(ADVForce1, "0.")
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
                 CalculateVForceSlope()
-            Case 6
+            Case calvforce2
                 ADVForce2 = 0
                 For i = 2 To SampleCount
                     ADVForce2 = ADVForce2 + vforce(i)
                 Next
                 ADVForce2 = ADVForce2 / (SampleCount - 1) / forceconv / vforcecal
-                calmode = 0
+                calmode = datacollect
                 LabelADVForce2.Text = Format$(ADVForce2, "0.")
                 CheckBoxTimeEndPoint.Checked = False
                 TextTimeTarget.Text = "0.0"
@@ -270,7 +270,7 @@ Partial Friend Class MainForm
         ' mean in unscaled units rather than scaled by the old factor.
         hforcecal = 1
         hforceoffset = 0
-        calmode = 3
+        calmode = calhforce1
         StartStopTest()
     End Sub
 
@@ -279,7 +279,7 @@ Partial Friend Class MainForm
         TextTimeTarget.Text = "2.0"
         hforcecal = 1
         hforceoffset = 0
-        calmode = 4
+        calmode = calhforce2
         StartStopTest()
     End Sub
 
@@ -290,7 +290,7 @@ Partial Friend Class MainForm
         ' recorded mean by vforcecal.
         vforcecal = 1
         vforceoffset = 0
-        calmode = 5
+        calmode = calvforce1
         StartStopTest()
     End Sub
 
@@ -299,7 +299,7 @@ Partial Friend Class MainForm
         TextTimeTarget.Text = "2.0"
         vforcecal = 1
         vforceoffset = 0
-        calmode = 6
+        calmode = calvforce2
         StartStopTest()
     End Sub
 

@@ -33,45 +33,45 @@ Module PacerDeclares
     ' Main data input arrays based on input sample rate
     Public sample2process As Integer = 0
     ''' <summary>
-    ''' Upper bound 1200000 matches samplemax and gives 1,200,001 elements. Each Single array takes
+    ''' The upper bound samplemax gives 1,200,001 elements. Each Single array takes
     ''' about 4.8 MB, and all of them are allocated when the module is first used.
     ''' </summary>
-    Public timepoint(1200000) As Single
+    Public timepoint(samplemax) As Single
     ' note all analog input channels are referred to as VForce but have been adjusted for horizontal or vertical support
-    Public distanceraw(1200000) As Single
-    Public hforceraw(1200000) As Single
-    Public vforceraw(1200000) As Single
-    Public vforce1raw(1200000) As Single
-    Public vforce2raw(1200000) As Single
-    Public vforce3raw(1200000) As Single
-    Public vforce4raw(1200000) As Single
+    Public distanceraw(samplemax) As Single
+    Public hforceraw(samplemax) As Single
+    Public vforceraw(samplemax) As Single
+    Public vforce1raw(samplemax) As Single
+    Public vforce2raw(samplemax) As Single
+    Public vforce3raw(samplemax) As Single
+    Public vforce4raw(samplemax) As Single
 
     ' Main calculated arrays based on output sample rate
     ' note all analog input channels are referred to as VForce but have been adjusted for horizontal or vertical support
-    Public distance(1200000) As Single
-    Public velocity(1200000) As Single
-    Public acceleration(1200000) As Single
-    Public work(1200000) As Single
-    Public power(1200000) As Single
-    Public hforce(1200000) As Single
-    Public vforce(1200000) As Single
-    Public vforce1(1200000) As Single
-    Public vforce2(1200000) As Single
-    Public vforce3(1200000) As Single
-    Public vforce4(1200000) As Single
+    Public distance(samplemax) As Single
+    Public velocity(samplemax) As Single
+    Public acceleration(samplemax) As Single
+    Public work(samplemax) As Single
+    Public power(samplemax) As Single
+    Public hforce(samplemax) As Single
+    Public vforce(samplemax) As Single
+    Public vforce1(samplemax) As Single
+    Public vforce2(samplemax) As Single
+    Public vforce3(samplemax) As Single
+    Public vforce4(samplemax) As Single
 
-    Public COPap(1200000) As Single
-    Public COPml(1200000) As Single
+    Public COPap(samplemax) As Single
+    Public COPml(samplemax) As Single
     Public CenterCOP As Boolean = True
     Public platelength As Single = 0.816
     Public platewidth As Single = 0.3873
     Public vforcethreshold As Single = 40
 
-    Public HRData(1200000) As Single
-    Public progvelocity(1200000) As Single
-    Public pacertimepoint(1200000) As Single
-    Public pacerdistance(1200000) As Single
-    Public pacervelocity(1200000) As Single
+    Public HRData(samplemax) As Single
+    Public progvelocity(samplemax) As Single
+    Public pacertimepoint(samplemax) As Single
+    Public pacerdistance(samplemax) As Single
+    Public pacervelocity(samplemax) As Single
     Public hrunits As String = "bpm"
 
     Public Structure programstage
@@ -101,7 +101,7 @@ Module PacerDeclares
     Public distancecalibration As Single
     Public elapsedtime As Single
     ''' <summary>
-    ''' Same value as the upper bound of the per-sample arrays above.
+    ''' The upper bound of the per-sample arrays above.
     ''' </summary>
     Public Const samplemax As Integer = 1200000
     Public licensed As Boolean

@@ -277,7 +277,7 @@ Partial Friend Class MainForm
             PrintLine(1, "Pacer Performance System")
             PrintLine(1, "Version 5 datafile")
             PrintLine(1, Athlete(CurrentAthlete).PlayerID, Athlete(CurrentAthlete).Firstname, Athlete(CurrentAthlete).Surname, Athlete(CurrentAthlete).Bodymass)
-            If treadmilltype = 1 Then
+            If treadmilltype = forcetreadmill Then
                 PrintLine(1, "treadmilltype=Force3")
             Else
                 PrintLine(1, "treadmilltype=Curve3")
@@ -427,7 +427,7 @@ Partial Friend Class MainForm
         'Check if the data has been saved before doing something like making a new test. 
 
         'tes if the data has been saved
-        If datasaved = False And calmode = 0 Then
+        If datasaved = False And calmode = datacollect Then
 
             Dim mypick As MsgBoxResult
             mypick = MsgBox("You have not saved the data from the previous trial. Do you want to save this data first?", MsgBoxStyle.YesNoCancel, "Collected data has not been saved")

@@ -227,7 +227,7 @@ Partial Class MainForm
         ' StopStreaming turns it on again.
         USBConnectionTimer.Enabled = False
         Device = TheDevice.GetUSBConnectionStatus      'get connection status message - normally -5
-        If Device = -5 Then     'device not attached or not initialised
+        If Device = NotFound Then     'device not attached or not initialised
             TheDevice.ResetDeviceFlags()
             USBConnectionTimer.Enabled = True
             Exit Sub
@@ -237,10 +237,10 @@ Partial Class MainForm
         If RestartCounter <> 0 Then
             TheDevice.StartingDevice(StartingBaudRate)
         Else
-            Device = -5
+            Device = NotFound
             TheDevice.ResetDeviceFlags()
             USBConnectionTimer.Enabled = True
-            RestartCounter = 12
+            RestartCounter = RESTART
         End If
     End Sub
     Sub ConnectionComplete()
@@ -254,7 +254,7 @@ Partial Class MainForm
             TheDevice.ResetDeviceFlags()
             USBConnectionTimer.Enabled = True
             USBDisconnection = False
-            Device = -5
+            Device = NotFound
         End If
         If TheDevice.UpdateOptionList = True Then
             Device = TheDevice.OptionToDevice(XPV6Product)
@@ -265,7 +265,7 @@ Partial Class MainForm
             ' report are done.
             WasConnected = True
         Else
-            TheDevice.XPVn(255, DeviceBaudRate)   'unable to find option list - just attempt to reboot XPVn
+            TheDevice.XPVn(ForceHardwareReset, DeviceBaudRate)   'unable to find option list - just attempt to reboot XPVn
         End If
     End Sub
     Sub StartStreaming(ByVal State As Boolean)
@@ -313,8 +313,8 @@ Partial Class MainForm
     Private Sub XPVnInitialise()
         Dim TheDevice As Object
         TheDevice = New XPVn_Support
-        RestartCounter = 12
-        Device = -5     'no functional device attached or not initialised
+        RestartCounter = RESTART
+        Device = NotFound     'no functional device attached or not initialised
         ' LastDevice starts different from Device so the first SetXPVTEXTFromDevice call is not
         ' skipped.
         LastDevice = -6

@@ -133,7 +133,7 @@ Partial Friend Class MainForm
             GeneratePerformanceReport()
             PlotSeries()
             ' A zero or calibration run is not a trial of an athlete, so it is not marked unsaved.
-            If calmode <> 0 Then CalZero() Else datasaved = False
+            If calmode <> datacollect Then CalZero() Else datasaved = False
             WriteToExcel()
         End If
     End Sub
@@ -141,7 +141,7 @@ Partial Friend Class MainForm
     Sub CleanUpForExit()
         Dim TheDevice As Object
         TheDevice = New XPVn_Support
-        TheDevice.XPVn(252, DeviceBaudRate)
+        TheDevice.XPVn(ForceResetHold, DeviceBaudRate)
         CleanUpExcel()
         SaveSettings()
         End

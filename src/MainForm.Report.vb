@@ -231,7 +231,7 @@ Partial Friend Class MainForm
         Dim symmetryindex As Single
 
         'treadmill
-        If PacerDeclares.treadmilltype = 1 Then
+        If PacerDeclares.treadmilltype = forcetreadmill Then
             ' Type 1 averages six ratios. Flight and contact ratios are reported but are not part
             ' of the index. For example, ratios of 1.02, 0.98, 1.00, 1.04, 0.96 and 1.00 give
             ' 1.000.
@@ -240,7 +240,7 @@ Partial Friend Class MainForm
         End If
 
         'static
-        If PacerDeclares.treadmilltype = 2 Then
+        If PacerDeclares.treadmilltype = curve3 Then
             ' Type 2 uses only the force and power ratios. Any other type leaves the index at 0,
             ' the default for a Single.
             symmetryindex = PacerDeclares.stephforceratio + PacerDeclares.stepvforceratio + PacerDeclares.steppowerratio
@@ -296,7 +296,7 @@ Partial Friend Class MainForm
 
         ' The work row appears only for type 1, the same type whose symmetry index includes the
         ' work ratio.
-        If PacerDeclares.treadmilltype = 1 Then
+        If PacerDeclares.treadmilltype = forcetreadmill Then
             Report &= "work (j)" & vbTab & vbTab & Format(((PacerDeclares.averagerightstepwork + PacerDeclares.averageleftstepwork) / 2), "0.0") & vbTab & vbTab & Format(PacerDeclares.averageleftstepwork, "0.0") & vbTab & vbTab & Format(PacerDeclares.averagerightstepwork, "0.0") & vbTab & vbTab & Format(PacerDeclares.stepworkratio, "0.000") & vbCrLf
         End If
         ' The symmetry line is printed for every type. It shows 0.000 when the type is neither 1

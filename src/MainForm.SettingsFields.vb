@@ -7,18 +7,18 @@ Partial Friend Class MainForm
 
         ' These devices run at a fixed rate, which replaces the saved one before the list is
         ' filled. Other devices keep their saved rate.
-        If PublicStorage.Device = 5 Then PublicStorage.SampleRate = 200
-        If PublicStorage.Device = 6 Then PublicStorage.SampleRate = 200
+        If PublicStorage.Device = Force_2_200Hz Then PublicStorage.SampleRate = 200
+        If PublicStorage.Device = Force_3_200Hz Then PublicStorage.SampleRate = 200
 
-        If PublicStorage.Device = 11 Then PublicStorage.SampleRate = 1000
-        If PublicStorage.Device = 15 Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = Force_2_1000Hz Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = Force_2_1000Hz_XPV8 Then PublicStorage.SampleRate = 1000
 
-        If PublicStorage.Device = 12 Then PublicStorage.SampleRate = 1000
-        If PublicStorage.Device = 16 Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = Force_3_1000Hz Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = Force_3_1000Hz_XPV8 Then PublicStorage.SampleRate = 1000
 
-        If PublicStorage.Device = 7 Then PublicStorage.SampleRate = 200
+        If PublicStorage.Device = Curve_3_200Hz Then PublicStorage.SampleRate = 200
 
-        If PublicStorage.Device = 13 Then PublicStorage.SampleRate = 1000
+        If PublicStorage.Device = Curve_3_1000Hz Then PublicStorage.SampleRate = 1000
 
         Try
             Dim f As Integer
@@ -72,8 +72,8 @@ Partial Friend Class MainForm
             End If
 
             ' A type other than 1 or 2 leaves both radio buttons as they were.
-            If PacerDeclares.treadmilltype = 1 Then Me.RadioButtonForceTreadmill.Checked = True
-            If PacerDeclares.treadmilltype = 2 Then Me.RadioButtoncurve3.Checked = True
+            If PacerDeclares.treadmilltype = forcetreadmill Then Me.RadioButtonForceTreadmill.Checked = True
+            If PacerDeclares.treadmilltype = curve3 Then Me.RadioButtoncurve3.Checked = True
         Catch ex As Exception
             ' Fields set before the failure keep their new values, and the rest are skipped.
             MsgBox("Error loading settings into the forms." & vbCrLf & ex.ToString)

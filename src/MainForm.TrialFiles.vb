@@ -40,7 +40,7 @@ Partial Friend Class MainForm
             PrintLine(1, "Pacer Performance System")
             PrintLine(1, "Version 6 datafile")
             PrintLine(1, Athlete(CurrentAthlete).PlayerID, Athlete(CurrentAthlete).Firstname, Athlete(CurrentAthlete).Surname, Athlete(CurrentAthlete).Bodymass)
-            If treadmilltype = 1 Then
+            If treadmilltype = forcetreadmill Then
                 PrintLine(1, "treadmilltype=Force3")
             Else
                 PrintLine(1, "treadmilltype=Curve3")
