@@ -4,7 +4,7 @@ Public Class XPVn_Support
     ''' USBReadStatus is shared by ReadToBuffer and ServiceUSBReadDelay; 0 means the last read
     ''' succeeded.
     ''' </summary>
-    Private USBReadStatus As Integer, USBReadFailCount As Integer
+    Private USBReadStatus As Integer
 #Region "    Procedures Developed for the XPV6"
     Public Function GetADSamplingRate() As Integer
         ' *************************************************************************************************************
@@ -40,7 +40,7 @@ Public Class XPVn_Support
         Resp = Resp And IsXPV6Function() 'NOT AN XPV6 or UNABLE TO OPEN USB CHANNEL
         If Not Resp Then Exit Function
         If Samples = 0 Then
-            XPVn(204, 0)
+            XPVn(XPADSamplingRate, 0)
         Else
             ' The unit counts a 1 kHz clock. 200 gives a period of 5, 600 gives 1 and 300 gives 3.
             ' With integer division the real rate is 1000 / Period, so 300 requested gives about
@@ -50,13 +50,13 @@ Public Class XPVn_Support
             ' below 4 give 255. A rate of 0 is sent as 0 above, avoiding division by zero.
             If Period < 1 Then Period = 1
             If Period > 255 Then Period = 255
-            XPVn(204, Convert.ToInt32(Period))
+            XPVn(XPADSamplingRate, Period)
         End If
         ' Records the requested rate, not 1000 / Period.
         XPV6SampleRate = Samples
         Return (Resp)
     End Function 'SetADSamplingRate
-    Public Function SetADChennelFlags(ByVal EnableFlags As Integer) As Boolean
+    Public Function SetADChannelFlags(ByVal EnableFlags As Integer) As Boolean
         ' *************************************************************************************************************
         ' PURPOSE: To set the A/D converters ON/OFF flag so that only channels that are required can be enabled.
         ' INPUT: The converter channel flags where bit-0:Ch-1, bit-1:Ch-2 ... to be Enabled (only bits 0 to 3 are used).
@@ -65,12 +65,12 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         Dim Resp As Boolean = True 'return value
         ' Only the four channel bits are kept: 0x1F becomes 0x0F.
-        EnableFlags = CByte(EnableFlags And 15)
+        EnableFlags = EnableFlags And XPADControlBitsMask
 
         If GetResource(DISPLACEMENTCHANNELS) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
         Resp = Resp And IsXPV6Function() 'NOT AN XPV6 or UNABLE TO OPEN USB CHANNEL
         If Not Resp Then Exit Function
-        XPVn(205, EnableFlags) 'SET an A/D channel enable flags where bit-0: channel-1, ...
+        XPVn(XPADControlBits, EnableFlags) 'SET an A/D channel enable flags where bit-0: channel-1, ...
         XPV6ADChannelFlags = EnableFlags
         Resp = True 'RETURN SUCCESS
         Return (Resp)
@@ -96,11 +96,11 @@ Public Class XPVn_Support
         Dim Resp As Boolean
         Resp = True
         ' Resource 7 is the buzzer; LoadResourceTable gives one only to an XPV6.
-        If GetResource(7) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
+        If GetResource(BUZZER) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
         Resp = Resp And IsXPV6Function() 'NOT AN XPV6 or UNABLE TO OPEN USB CHANNEL
         If Not Resp Then Return Resp
         'SEND A COMMAND FOR THE BUZZER TO TURN ON/OFF
-        If State Then XPVn(196, 0) Else XPVn(197, 0)
+        If State Then XPVn(XPBuzzerOn, 0) Else XPVn(XPBuzzerOff, 0)
 
         ' GetBuzzerState returns this record, not a reading from the unit.
         XPV6LastBuzzerState = State 'RECORD THE BUZZER STATE
@@ -115,10 +115,10 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         Dim Resp As Boolean
         Resp = True
-        If GetResource(7) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
+        If GetResource(BUZZER) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
         Resp = Resp And IsXPV6Function() 'NOT AN XPV6 or UNABLE TO OPEN USB CHANNEL
         If Not Resp Then Exit Function
-        XPVn(198, 0) 'SEND A COMMAND FOR THE BUZZER TO TURN ON THEN AUTOMATICALLY OFF
+        XPVn(XPBuzzerOnAutoOff, 0) 'SEND A COMMAND FOR THE BUZZER TO TURN ON THEN AUTOMATICALLY OFF
         ' The unit switches the buzzer off by itself, so the record is left as off.
         XPV6LastBuzzerState = False 'RECORD THE BUZZER STATE
         Return (Resp)
@@ -136,12 +136,12 @@ Public Class XPVn_Support
         If Duration < 0.1 Then Duration = 0.1 ' Error trapping
         If Duration > 25.5 Then Duration = 25.5
         Resp = True
-        If GetResource(7) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
+        If GetResource(BUZZER) < 1 Then Resp = False 'NO CONNECTION AVAILABLE
         Resp = Resp And IsXPV6Function() 'NOT AN XPV6 or UNABLE TO OPEN USB CHANNEL
         If Not Resp Then Exit Function
         ' Sent in 0.1 s units in one byte: 2.5 s gives 25 and 25.5 s gives 255. Convert.ToInt32
         ' rounds to the nearest integer, halves to even.
-        XPVn(195, Convert.ToInt32(Duration * 10)) ' Send the time
+        XPVn(XPBuzzerDuration, Convert.ToInt32(Duration * 10)) ' Send the time
         Return (Resp) 'RECORD STATUS
     End Function 'End SetBuzzerDuration
 #End Region
@@ -152,25 +152,25 @@ Public Class XPVn_Support
     ''' DeviceToProduct. Entries 14 to 17 are not set here.
     ''' </summary>
     Public Sub InitialiseDefaultData()
-        For I = 1 To 31
+        For I = 1 To MaxOption
             OptionList(I) = False
         Next I
 
         OptionList(16) = False
 
-        ProductName(1) = "Custom Selection"
-        ProductName(2) = Model(1)
-        ProductName(3) = Model(1) & "  KMS, 1000Hz"
-        ProductName(4) = Model(1) & "  BMS, 1000Hz"
-        ProductName(5) = "Force 2, 200Hz"
-        ProductName(6) = "Force 3, 200Hz"
-        ProductName(7) = "Curve 3, 200Hz"
-        ProductName(8) = "400S, 200Hz"
-        ProductName(9) = "400S, 600Hz"
-        ProductName(10) = "400S+, 1000Hz"
-        ProductName(11) = "Force 2, 1000Hz"
-        ProductName(12) = "Force 3, 1000Hz"
-        ProductName(13) = "Curve 3, 1000Hz"
+        ProductName(CustomSelection) = "Custom Selection"
+        ProductName(XPV6) = Model(1)
+        ProductName(XPV6KMS) = Model(1) & "  KMS, 1000Hz"
+        ProductName(XPV6BMS) = Model(1) & "  BMS, 1000Hz"
+        ProductName(Force_2_200Hz) = "Force 2, 200Hz"
+        ProductName(Force_3_200Hz) = "Force 3, 200Hz"
+        ProductName(Curve_3_200Hz) = "Curve 3, 200Hz"
+        ProductName(P400S_200Hz) = "400S, 200Hz"
+        ProductName(P400S_600Hz) = "400S, 600Hz"
+        ProductName(P400S_1000Hz) = "400S+, 1000Hz"
+        ProductName(Force_2_1000Hz) = "Force 2, 1000Hz"
+        ProductName(Force_3_1000Hz) = "Force 3, 1000Hz"
+        ProductName(Curve_3_1000Hz) = "Curve 3, 1000Hz"
 
     End Sub
     Public Function IsDeviceAnXPV6() As Boolean
@@ -275,11 +275,11 @@ Public Class XPVn_Support
         ' SET EXPECTED RETURN VALUES
         Dim RetVal As Boolean = False
 
-        If Dcode < 2 Then Exit Function
+        If Dcode < XPV6 Then Exit Function
         RetVal = True
 
         'IF ANY NEW INFORMATION THEN UPDATE THE OPTION LIST
-        If (Dcode >= 2) And (Dcode <= 4) Then UpdateOptionList()
+        If (Dcode >= XPV6) And (Dcode <= XPV6BMS) Then UpdateOptionList()
 
         ' *** IS THE DEVICE CONFIGURED AS EACH XPV6 PRODUCT? ***
         If OptionList(4) = TRUE Then 'YES, IT WAS BORN XPV6
@@ -366,7 +366,6 @@ Public Class XPVn_Support
             USB_write(StartCommand) ' start streaming data
 
             'SET ZERO, WATCHDOG AND DUMP COUNT PARAMETERS
-            USBReadFailCount = 3 '= 3 strikes and out.
             ' Purge(0) above clears only the driver buffer and the bad counters. Text already in
             ' ReadBlock stays and is parsed first.
             MainForm.USB_Read_Period.Enabled = True ' begin polling the USB Controller
@@ -493,7 +492,7 @@ Public Class XPVn_Support
         Dim Resp As String = ""
         ' Device -5 means no unit is identified, so the rate shows as undefined even while
         ' DeviceBaudRate holds the rate being tried.
-        If Device = -5 Then Resp = USBBitRateString(0) Else Resp = USBBitRateString(DeviceBaudRate)
+        If Device = NotFound Then Resp = USBBitRateString(0) Else Resp = USBBitRateString(DeviceBaudRate)
         Return (Resp)
     End Function
     ''' <summary>
@@ -505,9 +504,9 @@ Public Class XPVn_Support
         ' OUTPUT: 1 = ON, 0 = OFF, -2 = no valid status data, -3 = resource not available.
         ' ********************************************************************************************************
         Dim Resp As Integer = -3
-        If GetResource(2) = 0 Then Return (Resp)
+        If GetResource(DTOACHANNELNUMBER) = 0 Then Return (Resp)
         Resp = -2
-        If Not ((HeartCodeData And 20480) = 20480) Then Return (Resp)
+        If Not ((HeartCodeData And HEARTCODEID) = HEARTCODEID) Then Return (Resp)
         Resp = 1
         If IsDeviceAnXPV6() Then Return (Resp)
         ' Valid and bit 0x0800 clear means on: 0x5000 gives 1, 0x5800 gives 0. An XPV6 reports 1
@@ -522,7 +521,7 @@ Public Class XPVn_Support
         Dim Resp As Integer = GetHeartRateStatus()
         If Resp < 0 Then Return (Resp)
         ' Heart rate is the high byte of channel 6: 0x4B20 gives 75. "\" binds tighter than And.
-        Resp = Convert.ToInt16(Channel6(CurIndex) \ 256 And 255)
+        Resp = Convert.ToInt16(Channel6(CurIndex) \ 256 And BYTEMASK)
         Return (Resp)
     End Function
     Public Function GetHeartRateStatus() As Integer
@@ -532,9 +531,9 @@ Public Class XPVn_Support
         '         otherwise the status code.
         ' ********************************************************************************************************
         Dim Resp As Integer = -3
-        If GetResource(3) = 0 Then Return (Resp)
+        If GetResource(HEARTRATE) = 0 Then Return (Resp)
         Resp = -2
-        If Not ((HeartCodeData And 20480) = 20480) Then Return (Resp)
+        If Not ((HeartCodeData And HEARTCODEID) = HEARTCODEID) Then Return (Resp)
         Resp = -1
         ' Bit 0x0100 set means a receiver is fitted, and bit 0x0200 set means it has a signal. The
         ' low five bits (0 to 31) are the status code. A code of 0 in those bits returns 0, the
@@ -551,9 +550,9 @@ Public Class XPVn_Support
         ' OUTPUT: 1 = ON, 0 = OFF, -2 = no valid status data, -3 = resource not available.
         ' ********************************************************************************************************
         Dim Resp As Integer = -3
-        If GetResource(5) = 0 Then Return (Resp)
+        If GetResource(TACHOMETER) = 0 Then Return (Resp)
         Resp = -2
-        If Not ((HeartCodeData And 20480) = 20480) Then Return (Resp)
+        If Not ((HeartCodeData And HEARTCODEID) = HEARTCODEID) Then Return (Resp)
         ' Bit 0x0400 clear means on: 0x5000 gives 1, 0x5400 gives 0.
         If (HeartCodeData And 21504) = 20480 Then Resp = 1 Else Resp = 0
         Return (Resp)
@@ -596,14 +595,14 @@ Public Class XPVn_Support
         If Not RESOURCETABLELOADED AndAlso Not LoadResourceTable() Then Return (Resp)
         Resp = -1
         Select Case Resource
-            Case 0 : Resp = FORCECHANNELS
-            Case 1 : Resp = DISPLACEMENTCHANNELS
-            Case 2 : Resp = DTOACHANNELS
-            Case 3 : Resp = HEARTRATEAVAILABLE
-            Case 4 : Resp = SWITCHINPUTSAVAILABLE
-            Case 5 : Resp = TACHOMETERAVAILABLE
-            Case 6 : Resp = TIMERAVAILABLE
-            Case 7 : Resp = BUZZERAVAILABLE
+            Case FORCECHANNELNUMBER : Resp = FORCECHANNELS
+            Case DISPLACEMENTCHANNELNUMBER : Resp = DISPLACEMENTCHANNELS
+            Case DTOACHANNELNUMBER : Resp = DTOACHANNELS
+            Case HEARTRATE : Resp = HEARTRATEAVAILABLE
+            Case SWITCHINPUTS : Resp = SWITCHINPUTSAVAILABLE
+            Case TACHOMETER : Resp = TACHOMETERAVAILABLE
+            Case TIMER : Resp = TIMERAVAILABLE
+            Case BUZZER : Resp = BUZZERAVAILABLE
             Case Else : Resp = -1
         End Select
         Return (Resp)
@@ -697,7 +696,7 @@ Public Class XPVn_Support
         ' PURPOSE: To load the table of resources available on the connected device from its options.
         ' ********************************************************************************************************
         Dim Resp As Boolean = False
-        If Device < 2 Then
+        If Device < XPV6 Then
             RESOURCETABLELOADED = Resp
         Else
             If OptionList(4) Then ' XPV6
@@ -744,13 +743,13 @@ Public Class XPVn_Support
         Dim Resp As Boolean = IsXPV6Function()
         ' Period * 10 above 255 is split by XPV6Command into channel and data bytes: 30 becomes
         ' 300, sent as channel 1 and data 44. A Period of 0 stays 0.
-        If Resp Then XPVn(204, Convert.ToInt32(Period * 10))
+        If Resp Then XPVn(XPADSamplingRate, Period * 10)
         Return (Resp)
     End Function
     Public Function RequestSwAndTime() As Boolean
         Dim Resp As Boolean = True
-        If GetResource(4) < 1 Then Resp = False
-        If Resp Then XPVn(193, 0)
+        If GetResource(SWITCHINPUTS) < 1 Then Resp = False
+        If Resp Then XPVn(XPGetSwitchStateAndTime, 0)
         Return (Resp)
     End Function
     Public Function DAoutput(ByVal Dadata As Single) As Integer
@@ -758,30 +757,30 @@ Public Class XPVn_Support
         ' PURPOSE: To set the analogue output in percent (0 to 100).
         ' OUTPUT: -1 = not available, 0 = unchanged, 1 = clamped, 2 = sent.
         ' ********************************************************************************************************
-        Dim Resp As Integer = -1
-        If GetResource(2) < 1 Then Return (Resp)
+        Dim Resp As Integer = DAError
+        If GetResource(DTOACHANNELNUMBER) < 1 Then Return (Resp)
         If Dadata < 0 Then
             Dadata = 0
-            Resp = 1
+            Resp = DAClipped
         End If
         If Dadata > 100 Then
             Dadata = 100
-            Resp = 1
+            Resp = DAClipped
         End If
         ' The comparison uses the clamped value, so a repeated out-of-range request also returns
         ' 0.
         If LastDtoAValue = Dadata Then
-            Resp = 0
+            Resp = DANoChange
         Else
             If IsXPV6Function() Then
                 ' 8-bit on an XPV6, 12-bit otherwise. 50% gives 127.5, rounded to 128, and 2047.5,
                 ' rounded to 2048; Convert.ToInt32 rounds halves to even.
-                XPVn(203, Convert.ToInt32(Dadata * 255 / 100))
-                If Resp = -1 Then Resp = 2
+                XPVn(XPdaout, Convert.ToInt32(Dadata * 255 / 100))
+                If Resp = DAError Then Resp = DAWritten
             End If
             If IsXPV78Function() Then
-                XPVn(90, Convert.ToInt32(Dadata * 4095 / 100))
-                If Resp = -1 Then Resp = 2
+                XPVn(UpdateDA, Convert.ToInt32(Dadata * 4095 / 100))
+                If Resp = DAError Then Resp = DAWritten
             End If
             LastDtoAValue = Dadata
         End If
@@ -791,8 +790,8 @@ Public Class XPVn_Support
         Dim Resp As Integer = 0
         ' A reply starting with "!!!" gives -5, and any other reply gives -4. Device -3 overrides
         ' both. These are the codes DeviceToProduct names.
-        If Mid(Is_USB_Device_Connected(), 1, 3) <> "!!!" Then Resp = -4 Else Resp = -5
-        If Device = -3 Then Resp = -3
+        If Mid(Is_USB_Device_Connected(), 1, 3) <> "!!!" Then Resp = Connected Else Resp = NotFound
+        If Device = Disconnection Then Resp = Disconnection
         Return (Resp)
     End Function
     Public Sub ResetDeviceFlags()
@@ -828,25 +827,25 @@ Public Class XPVn_Support
         ' Forces GetResource to rebuild the resource table on its next call.
         RESOURCETABLELOADED = False
         ' -5 is the "not found" code tested by GetBaudRate, SendDataToXPVn and the name functions.
-        Device = -5
+        Device = NotFound
         WasConnected = False
     End Sub
     Public Function ResetTimer() As Boolean
         Dim Resp As Boolean = True
-        If GetResource(6) < 1 Then Resp = False
-        If Resp Then XPVn(199, 0)
+        If GetResource(TIMER) < 1 Then Resp = False
+        If Resp Then XPVn(XPResetTimer, 0)
         Return (Resp)
     End Function
     Public Function StartTimer() As Boolean
         Dim Resp As Boolean = True
-        If GetResource(6) < 1 Then Resp = False
-        If Resp Then XPVn(201, 0)
+        If GetResource(TIMER) < 1 Then Resp = False
+        If Resp Then XPVn(XPStart, 0)
         Return (Resp)
     End Function
     Public Function StopTimer() As Boolean
         Dim Resp As Boolean = True
-        If GetResource(6) < 1 Then Resp = False
-        If Resp Then XPVn(192, 0)
+        If GetResource(TIMER) < 1 Then Resp = False
+        If Resp Then XPVn(XPStop, 0)
         Return (Resp)
     End Function
     ''' <summary>
@@ -854,17 +853,17 @@ Public Class XPVn_Support
     ''' </summary>
     Public Sub StartingDevice(ByVal TryBaudRate As Integer)
         Select Case TryBaudRate
-            Case 1000000
-                DeviceBaudRate = 1000000
+            Case B1Mbps
+                DeviceBaudRate = B1Mbps
                 ReadSystemInformation = XPVnReadSystemInfo
-            Case 500000
-                DeviceBaudRate = 500000
+            Case B500kbps
+                DeviceBaudRate = B500kbps
                 ReadSystemInformation = XPVnReadSystemInfo
-            Case 115000
-                DeviceBaudRate = 115000
-                ReadSystemInformation = Chr(&HCFS)
+            Case B115kbps
+                DeviceBaudRate = B115kbps
+                ReadSystemInformation = Chr(XPReqsysinfo)
         End Select
-        XPVn(255, DeviceBaudRate) ' JUST RESET (COLD RESTART)
+        XPVn(ForceHardwareReset, DeviceBaudRate) ' JUST RESET (COLD RESTART)
     End Sub
     ''' <summary>
     ''' Consumes complete packets from ReadBlock and leaves an incomplete tail in place for the next
@@ -877,10 +876,9 @@ Public Class XPVn_Support
         ' INPUT: Device code, display flag, auto stop flag and packet size (False = long, True = short).
         ' OUTPUT: FlowStoppedStatus = packet status, 4 = incomplete packet, 5 = data flow stopped.
         ' ********************************************************************************************************
-        Dim Length As Integer
         ' Only device codes above 4 are parsed here. Codes 2 to 4 consume nothing.
-        If Dcode > 4 Then
-            If Not PacketSize Then XPVnBlockLength = 59 Else XPVnBlockLength = 39
+        If Dcode > XPV6BMS Then
+            If Not PacketSize Then XPVnBlockLength = XPVnLongBlockLength Else XPVnBlockLength = XPVnShortBlockLength
             Do
                 ' StringAfterChar ignores a "#" at position 0, so the search finds the first "#"
                 ' after the first character.
@@ -888,7 +886,7 @@ Public Class XPVn_Support
                 If StringAfterChar(ReadBlock, "#").Length < XPVnBlockLength Then
                     ' A device stop notice arrives as "#---!!!" and gives status 5. Status 4 means
                     ' the rest of a packet is still to come.
-                    If StringAfterChar(ReadBlock, "#") = "---!!!" Then FlowStoppedStatus = 5 Else FlowStoppedStatus = 4
+                    If StringAfterChar(ReadBlock, "#") = "---!!!" Then FlowStoppedStatus = FlowStop Else FlowStoppedStatus = InsufficientData
                     Exit Sub
                 End If
                 ' Drops everything up to this packet's "#". The decoders then consume the packet
@@ -898,7 +896,7 @@ Public Class XPVn_Support
                 If Not PacketSize Then PacketStatus = ProcessLongPacket() Else PacketStatus = ProcessShortPacket()
                 FlowStoppedStatus = PacketStatus
                 Select Case PacketStatus
-                    Case 0 ' Good packet
+                    Case GoodData ' Good packet
                         ' A good packet zeroes BadChecksumCount, so that count holds consecutive
                         ' bad checksums. BadPacketCount is not reset here.
                         BadChecksumCount = 0
@@ -909,7 +907,7 @@ Public Class XPVn_Support
                         ' With EnableDisplay True the index does not advance, so each packet
                         ' overwrites the same CurIndex slot.
                         If Not EnableDisplay Then PointerIncrement(AutoStop)
-                    Case 1 ' Bad checksum
+                    Case BadChecksum ' Bad checksum
                         BadChecksumCount += 1
                         TotalBadChecksumCount += 1
                         If LoggingPackets Then
@@ -927,9 +925,9 @@ Public Class XPVn_Support
                             RestoreGoodSample(CurIndex)
                             If Not EnableDisplay Then PointerIncrement(AutoStop)
                         End If
-                    Case 2
+                    Case NoPacketStart
                         Exit Sub
-                    Case 3 ' Bad packet
+                    Case BadPacket ' Bad packet
                         ' A malformed packet never advances the index. The decoder may have
                         ' consumed part of ReadBlock; the next "#" search finds the following
                         ' packet.
@@ -949,11 +947,6 @@ Public Class XPVn_Support
                     End If
                 End If
             Loop
-        End If
-        If Dcode >= 2 And Dcode < 5 Then
-            Length = ReadBlock.Length
-            If Length <> 0 Then
-            End If
         End If
     End Sub
     ''' <summary>
@@ -979,10 +972,10 @@ Public Class XPVn_Support
     ''' <summary>
     ''' If MinData is greater than MaxData, the result is MinData.
     ''' </summary>
-    Public Function DataClamp(ByVal InputlData As Integer, ByVal MinData As Integer, ByVal MaxData As Integer) As Integer
-        Dim Resp As Integer = InputlData
-        If InputlData > MaxData Then Resp = MaxData
-        If InputlData < MinData Then Resp = MinData
+    Public Function DataClamp(ByVal InputData As Integer, ByVal MinData As Integer, ByVal MaxData As Integer) As Integer
+        Dim Resp As Integer = InputData
+        If InputData > MaxData Then Resp = MaxData
+        If InputData < MinData Then Resp = MinData
         Return (Resp)
     End Function
     Public Sub ClearCurrentSample(ByVal LocalIndex As Integer)
@@ -1040,7 +1033,7 @@ Public Class XPVn_Support
         ' OUTPUT: 0 = good, 1 = bad checksum, 3 = bad packet.
         ' ********************************************************************************************************
         Checksum = 0
-        Dim Resp As Integer = 3
+        Dim Resp As Integer = BadPacket
         ' "H" can mark fields because hex digits never contain it.
         ReadBlock = StringAfterChar(ReadBlock, "H")
         ' The length test comes first. StringToChar gives "" when no comma follows, so
@@ -1048,34 +1041,34 @@ Public Class XPVn_Support
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel1(CurIndex) = Convert.ToUInt32(StringToChar(ReadBlock, ","), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel1(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel1(CurIndex)) And WORDMASK)
         ' StringAfterChars with 2 stops at the first "H" after position 0, which is the next
         ' field.
         ReadBlock = StringAfterChars(ReadBlock, "H", 2)
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel2(CurIndex) = Convert.ToUInt32(StringToChar(ReadBlock, ","), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel2(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel2(CurIndex)) And WORDMASK)
         ReadBlock = StringAfterChars(ReadBlock, "H", 2)
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel3(CurIndex) = Convert.ToUInt32(StringToChar(ReadBlock, ","), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel3(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel3(CurIndex)) And WORDMASK)
         ReadBlock = StringAfterChars(ReadBlock, "H", 2)
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel4(CurIndex) = Convert.ToUInt32(StringToChar(ReadBlock, ","), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel4(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel4(CurIndex)) And WORDMASK)
         ReadBlock = StringAfterChars(ReadBlock, "H", 2)
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel5(CurIndex) = Convert.ToUInt32(StringToChar(ReadBlock, ","), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel5(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel5(CurIndex)) And WORDMASK)
         ReadBlock = StringAfterChars(ReadBlock, "H", 2)
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel6(CurIndex) = Convert.ToUInt32(StringToChar(ReadBlock, ","), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel6(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel6(CurIndex)) And WORDMASK)
         ReadBlock = StringAfterChars(ReadBlock, "H", 2)
         If StringToChar(ReadBlock, ",").Length <> 4 Then Return (Resp)
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
@@ -1086,15 +1079,15 @@ Public Class XPVn_Support
         HeartCodeTemp = Convert.ToUInt16(StringToChar(ReadBlock, ","), 16)
         ' Only a word whose top nibble is 5 (0x5000) is kept. Any other leaves HeartCodeData at 0,
         ' which the status getters report as no valid data (-2).
-        If (HeartCodeTemp And 61440) = 20480 Then HeartCodeData = HeartCodeTemp Else HeartCodeData = 0
+        If (HeartCodeTemp And HEARTCODEMASK) = HEARTCODEID Then HeartCodeData = HeartCodeTemp Else HeartCodeData = 0
         ReadBlock = StringAfterChar(ReadBlock, ",")
-        Resp = 1
+        Resp = BadChecksum
         ' On a mismatch the channel values are already written at CurIndex; only Tachosample is
         ' left as it was.
         If Checksum <> Rxchks Then Return (Resp)
         ' The tachometer count is the low byte of channel 6. GetHeartRate reads the high byte.
-        Tachosample(CurIndex) = Convert.ToUInt32(Channel6(CurIndex) And 255)
-        Resp = 0
+        Tachosample(CurIndex) = Convert.ToUInt32(Channel6(CurIndex) And BYTEMASK)
+        Resp = GoodData
         Return (Resp)
     End Function
     ''' <summary>
@@ -1109,42 +1102,42 @@ Public Class XPVn_Support
         ' OUTPUT: 0 = good, 1 = bad checksum, 3 = bad packet.
         ' ********************************************************************************************************
         Checksum = 0
-        Dim Resp As Integer = 3
+        Dim Resp As Integer = BadPacket
         If TestForNonHexChar(ReadBlock.Substring(0, 4)) Then Return (Resp)
         Channel1(CurIndex) = Convert.ToUInt32(ReadBlock.Substring(0, 4), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel1(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel1(CurIndex)) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(4, 4)) Then Return (Resp)
         Channel2(CurIndex) = Convert.ToUInt32(ReadBlock.Substring(4, 4), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel2(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel2(CurIndex)) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(8, 4)) Then Return (Resp)
         Channel3(CurIndex) = Convert.ToUInt32(ReadBlock.Substring(8, 4), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel3(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel3(CurIndex)) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(12, 4)) Then Return (Resp)
         Channel4(CurIndex) = Convert.ToUInt32(ReadBlock.Substring(12, 4), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel4(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel4(CurIndex)) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(16, 4)) Then Return (Resp)
         Channel5(CurIndex) = Convert.ToUInt32(ReadBlock.Substring(16, 4), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel5(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel5(CurIndex)) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(20, 4)) Then Return (Resp)
         Channel6(CurIndex) = Convert.ToUInt32(ReadBlock.Substring(20, 4), 16)
-        Checksum = Convert.ToUInt16((Checksum + Channel6(CurIndex)) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + Channel6(CurIndex)) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(24, 4)) Then Return (Resp)
         HeartCodeTemp = Convert.ToUInt16(ReadBlock.Substring(24, 4), 16)
         Channel7(CurIndex) = HeartCodeTemp
-        Checksum = Convert.ToUInt16((Checksum + HeartCodeTemp) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + HeartCodeTemp) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(28, 4)) Then Return (Resp)
         XPVStatus = Convert.ToUInt32(ReadBlock.Substring(28, 4), 16)
         Channel8(CurIndex) = XPVStatus
-        Checksum = Convert.ToUInt16((Checksum + XPVStatus) And 65535)
+        Checksum = Convert.ToUInt16((Checksum + XPVStatus) And WORDMASK)
         If TestForNonHexChar(ReadBlock.Substring(32, 4)) Then Return (Resp)
         Rxchks = Convert.ToUInt32(ReadBlock.Substring(32, 4), 16)
         ' Same top-nibble filter as the long packet, applied after the raw word is kept in
         ' Channel7.
-        If (HeartCodeTemp And 61440) = 20480 Then HeartCodeData = HeartCodeTemp Else HeartCodeData = 0
-        Resp = 1
+        If (HeartCodeTemp And HEARTCODEMASK) = HEARTCODEID Then HeartCodeData = HeartCodeTemp Else HeartCodeData = 0
+        Resp = BadChecksum
         If Checksum <> Rxchks Then Return (Resp)
-        Tachosample(CurIndex) = Convert.ToUInt32(Channel6(CurIndex) And 255)
-        Resp = 0
+        Tachosample(CurIndex) = Convert.ToUInt32(Channel6(CurIndex) And BYTEMASK)
+        Resp = GoodData
         Return (Resp)
     End Function
     Private Function ProcessXPV6PlusPacket() As Integer
@@ -1195,19 +1188,19 @@ Public Class XPVn_Support
         ' removes spaces at both ends of the text already held.
         If USBReadStatus <> 0 Then ReadBlock = Trim(ReadBlock) Else ReadBlock = Trim(ReadBlock) & TempReadBlock
         ' If the USB has been disconnected
-        If USBDisconnection = True Then Read_Function = 70
+        If USBDisconnection = True Then Read_Function = SequenceComplete
         ' Every XPVn call sets Read_Function. When one state makes several XPVn calls, the last
         ' one decides the next state.
         Select Case Read_Function
 
-            Case 193 ' *** - 3) REQUEST THE SWITCH AND TIMER STATE ***
+            Case XPGetSwitchStateAndTime ' *** - 3) REQUEST THE SWITCH AND TIMER STATE ***
                 If Run_Flag = False Then
                 End If
 
                 '*** - 6) POLL FOR SYSTEM INFORMATION PASSED ***
-            Case 10
+            Case ReadSystemInfo
                 ' *** WAS THE XPVn CONNECTED ON EITHER TYPE OF BAUD RATE ***
-                If (DeviceBaudRate = 1000000 Or DeviceBaudRate = 500000) Then
+                If (DeviceBaudRate = B1Mbps Or DeviceBaudRate = B500kbps) Then
                     ' PURPOSE: READ SYSTEM INFORMATION AND PARSE
                     ' *** ONLY THE FIRST BLOCK IN THE DATA STREAM OF INFORMATION IS VALID ***
                     InfoStatus = StringToChar(Trim(ReadBlock), ",")
@@ -1225,16 +1218,16 @@ Public Class XPVn_Support
                         End If
                         ' XPVnInformation returns False only when the reply ends before all of its
                         ' fields are read. An unrecognised status word still returns True.
-                        If XPVnInformation(InfoStatus, DeviceBaudRate) = False Then XPVn(255, DeviceBaudRate) 'FAIL: RESTART
+                        If XPVnInformation(InfoStatus, DeviceBaudRate) = False Then XPVn(ForceHardwareReset, DeviceBaudRate) 'FAIL: RESTART
                         ' *** CHANGE TO CHECK IF THE DEVICE NEEDS CONFIGURATION ***
-                        If PCB_Options = "" Then XPVn(255, DeviceBaudRate)
+                        If PCB_Options = "" Then XPVn(ForceHardwareReset, DeviceBaudRate)
                         ' Calibration data is asked for only when no restart was asked for above.
-                        If Read_Function <> 255 Then XPVn(20, DeviceBaudRate)
+                        If Read_Function <> ForceHardwareReset Then XPVn(ReadCalInfo, DeviceBaudRate)
                     End If
                 End If
 
                 '*** ONLY FOR LEGACY XPV7 AND RESOLVE IN UPDATE TO XPV7
-                If DeviceBaudRate = 115000 Then
+                If DeviceBaudRate = B115kbps Then
                     ' At this rate the reply is a binary block of at least five bytes: a marker
                     ' byte, a version byte and three serial bytes. GetXPV6IdBlock copies them into
                     ' XPV6IdBytes(1) to (5).
@@ -1246,7 +1239,7 @@ Public Class XPVn_Support
                         ExecutingInitialisation = False ' Ready to try again
                     Else
                         ' *** IF THE REPLY IS AN XPV6 ***
-                        If ReadBlock.Substring(0, 1) = Chr(&HDF) Then ' last byte of ASCII control character prefix 
+                        If ReadBlock.Substring(0, 1) = Chr(XPId) Then ' last byte of ASCII control character prefix 
                             ' The block is recognised only by its first byte being 0xDF.
                             ' TestVersionNumber and TestSerialNumber check the same byte before
                             ' using XPV6IdBytes.
@@ -1279,18 +1272,18 @@ Public Class XPVn_Support
                             PCB_Options = "12578ACEHIKMORSU" ' Assume all options are available with XPV6
 
                             ' Goes straight to standby. This path makes no calibration request.
-                            XPVn(70, DeviceBaudRate)
+                            XPVn(SequenceComplete, DeviceBaudRate)
                         End If ' Got XPV6 version data but nothing more.
                     End If ' Message not empty
                 End If ' XPV7 legacy code.
 
                 If ExecutingInitialisation = False Then
                     ' *** NOT IN PROCESS OF INITIALISATION ***
-                    XPVn(10, DeviceBaudRate) ' REQUEST A SAMPLE OF SYSTEM INFORMATION
+                    XPVn(ReadSystemInfo, DeviceBaudRate) ' REQUEST A SAMPLE OF SYSTEM INFORMATION
                     ' After more than three unanswered requests the port is closed and the next
                     ' rate in TryNewDevice's cycle is tried. Its cold restart zeroes the counter
                     ' through ResetDeviceFlags.
-                    If InitialisationTryCounter > 3 Then
+                    If InitialisationTryCounter > TryCountMax Then
                         ' *** CLOSE THE CONNECTION BECAUSE IT IS NOT ROBUST ENOUGH ***
                         Close_USB_Port()
                         TryNewDevice(DeviceBaudRate)
@@ -1298,18 +1291,18 @@ Public Class XPVn_Support
                 End If
 
                 ' *** REQUEST XPVn CALIBRATION DATA ***
-            Case 20
+            Case ReadCalInfo
                 If USBDisconnection Then
-                    XPVn(70, DeviceBaudRate)
+                    XPVn(SequenceComplete, DeviceBaudRate)
                 Else
                     ' *** RESTART IF THE CALIBRATION DATA CANNOT BE DECODED ***
                     If XPVn_Cal_Data() = False Then
-                        XPVn(255, DeviceBaudRate) ' switch device or baud rate
+                        XPVn(ForceHardwareReset, DeviceBaudRate) ' switch device or baud rate
                     End If
                 End If
-                If Read_Function <> 255 Then XPVn(70, DeviceBaudRate) ' Go to standby now, unless restarting.
+                If Read_Function <> ForceHardwareReset Then XPVn(SequenceComplete, DeviceBaudRate) ' Go to standby now, unless restarting.
 
-            Case 25 ' *** REQUEST XPV7 AWAKE STATUS ***
+            Case IsXPVnAwake ' *** REQUEST XPV7 AWAKE STATUS ***
                 ' The reply must hold exactly "XPV7 AWAKE" before its first comma. A reply with no
                 ' comma yields a blank and counts as not awake.
                 If StringToChar(Trim(ReadBlock), ",") <> "XPV7 AWAKE" Then
@@ -1318,27 +1311,27 @@ Public Class XPVn_Support
                     AutoCheckOfXPV7 = True ' The XPV7 was answered, no buttons, switches online yet.
                 End If
 
-            Case 250
+            Case ResetComplete
                 ' *** NO CONNECTION ***
                 If USBDisconnection Then
-                    XPVn(70, DeviceBaudRate) ' Assume failure because of no connection
+                    XPVn(SequenceComplete, DeviceBaudRate) ' Assume failure because of no connection
                 Else
                     WaitFor_mS(10)
-                    XPVn(10, DeviceBaudRate) ' Its 600 ms wait for the reply replaces the 10 ms.
+                    XPVn(ReadSystemInfo, DeviceBaudRate) ' Its 600 ms wait for the reply replaces the 10 ms.
                 End If
 
-            Case 252 ' When Closing USB, stops the timer without reponse if function is executed after close ...
+            Case ForceResetHold ' When Closing USB, stops the timer without reponse if function is executed after close ...
                 ' This state does not re-arm the delay timer. After the close sequence in XPVn, no
                 ' further ticks run until another XPVn call arms it.
                 Read_Function = 252 'If the USB is closed then is is trying to read and so this keeps the function going.
 
-            Case 255
+            Case ForceHardwareReset
                 ' *** FIRST TIME FOR NO CONNECTION ***
                 If USBDisconnection Then
-                    XPVn(70, DeviceBaudRate) ' Assume failure because of no connection
+                    XPVn(SequenceComplete, DeviceBaudRate) ' Assume failure because of no connection
                 Else
                     ' *** RESET AT LOWER BAUD RATE ***
-                    Read_Function = 254 ' Reset required
+                    Read_Function = ForceResetLow ' Reset required
                     ' First half of the reset pulse. The line goes False here, True in state 254
                     ' after 10 ms, and state 253 then waits 500 ms before state 250 asks for
                     ' system information again. XPVn(255) has already driven the line True and
@@ -1348,27 +1341,27 @@ Public Class XPVn_Support
                 End If
 
                 ' *** SECOND STEP IN RESET ***
-            Case 254
-                Read_Function = 253
+            Case ForceResetLow
+                Read_Function = ForceResetHigh
                 USB_Reset_Line(True)
                 WaitFor_mS(10)
 
                 ' *** THIRD STEP IN RESET ***
-            Case 253
-                Read_Function = 250 ' No match now so sends a status
+            Case ForceResetHigh
+                Read_Function = ResetComplete ' No match now so sends a status
                 ' Only after this 500 ms wait does state 250 send the information request.
                 WaitFor_mS(500)
 
                 ' *** FOURTH STEP IN RESET ***
-            Case 251
+            Case ForceSoftwareReset
                 Open_USB_Device(DeviceBaudRate)
                 Purge(2)
-                Read_Function = 250 ' No match now so sends a status
+                Read_Function = ResetComplete ' No match now so sends a status
                 WaitFor_mS(50)
 
             Case 40 ' *** REQUEST XPVn NOTICE ***
                 If USBDisconnection Then
-                    XPVn(70, DeviceBaudRate) ' Assume failure because of no connection
+                    XPVn(SequenceComplete, DeviceBaudRate) ' Assume failure because of no connection
                 Else
                     Open_USB_Device(DeviceBaudRate) ' Ensure figure is set
                     Read_Function = 41
@@ -1376,12 +1369,12 @@ Public Class XPVn_Support
                     WaitFor_mS(1000)
                 End If
 
-            Case 60
-                XPVn(255, DeviceBaudRate)
+            Case EEPROMWrite
+                XPVn(ForceHardwareReset, DeviceBaudRate)
 
-            Case 51 ' *** REQUEST XPVn EEPROM CONTENTS ***
+            Case EEPROMReading ' *** REQUEST XPVn EEPROM CONTENTS ***
                 If USBDisconnection Then
-                    XPVn(70, DeviceBaudRate) ' Assume failure because of no connection
+                    XPVn(SequenceComplete, DeviceBaudRate) ' Assume failure because of no connection
                 Else
                     ' Start reading EEPROM process after nulls filtered.
                     For I1 = 0 To 255
@@ -1397,21 +1390,21 @@ Public Class XPVn_Support
                     EEBLOCK = EEBLOCK + 1 'Inc Counter for full block of memory
                     ' XPVn case 51 sends no further request once EEBLOCK reaches 16 and sets the
                     ' state to 52.
-                    XPVn(51, DeviceBaudRate) ' GO BACK AND GET MORE EEPROM DATA
+                    XPVn(EEPROMReading, DeviceBaudRate) ' GO BACK AND GET MORE EEPROM DATA
                 End If
 
-            Case 52 ' *** XPVn IS CONFINGURED AND READY FOR FURTHER ACTIONS ***
-                Read_Function = 70 ' Wait
+            Case EEReadAll ' *** XPVn IS CONFINGURED AND READY FOR FURTHER ACTIONS ***
+                Read_Function = SequenceComplete ' Wait
                 WaitFor_mS(10)
 
-            Case 70 ' *** STANDBY AFTER RECEIVING A RESPONSE ***
+            Case SequenceComplete ' *** STANDBY AFTER RECEIVING A RESPONSE ***
                 ' This state does not re-arm the delay timer itself, so polling rests here until
                 ' the next XPVn call.
                 MainForm.ConnectionComplete() ' Complete the startup process and give an indication
 
-            Case 90 ' *** SET ANALOGUE OUTPUT ***
+            Case UpdateDA ' *** SET ANALOGUE OUTPUT ***
 
-            Case 42
+            Case SetSampleLimit
 
         End Select
 
@@ -1580,17 +1573,17 @@ Public Class XPVn_Support
             ' The cycle is 1,000,000, then 500,000, then 115,000, then back to 1,000,000. The
             ' 115,000 rate uses a single-byte information request instead of XPVnReadSystemInfo.
             ' An unknown rate keeps DeviceBaudRate and only restarts.
-            Case 1000000
-                DeviceBaudRate = 500000
+            Case B1Mbps
+                DeviceBaudRate = B500kbps
                 ReadSystemInformation = XPVnReadSystemInfo
-            Case 500000
-                DeviceBaudRate = 115000
-                ReadSystemInformation = Chr(&HCFS)
-            Case 115000
-                DeviceBaudRate = 1000000
+            Case B500kbps
+                DeviceBaudRate = B115kbps
+                ReadSystemInformation = Chr(XPReqsysinfo)
+            Case B115kbps
+                DeviceBaudRate = B1Mbps
                 ReadSystemInformation = XPVnReadSystemInfo
         End Select
-        XPVn(255, DeviceBaudRate) ' JUST RESET (COLD RESTART)
+        XPVn(ForceHardwareReset, DeviceBaudRate) ' JUST RESET (COLD RESTART)
     End Sub ' End OpenNewDevice
     '--------------------------------------------------
     ' PROCEDURE: Return Baud Rate
@@ -1637,7 +1630,7 @@ Public Class XPVn_Support
         Dim Resp As Integer = 0
         ' Compares indexes 1 to 17, so ProductName needs index 17. A duplicate name returns its
         ' highest index.
-        For I = 1 To 17
+        For I = 1 To ProductNumber
             If ProductName(I) = ProductString Then Resp = I
         Next I
         Return (Resp) ' If set to zero the value is unknown.
@@ -1675,7 +1668,7 @@ Public Class XPVn_Support
         Select Case Dcode
             ' These presets set option 4, which DeviceToStartStop and LoadResourceTable treat as
             ' the XPV6 case.
-            Case 2 To 4 ' Custom or BMS or KMS
+            Case XPV6 To XPV6BMS ' Custom or BMS or KMS
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1693,7 +1686,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 5 ' Force2 200Hz
+            Case Force_2_200Hz ' Force2 200Hz
                 OptionList(1) = False
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1711,7 +1704,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 6 ' Force3 200 Hz
+            Case Force_3_200Hz ' Force3 200 Hz
                 OptionList(1) = False
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1729,7 +1722,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 7 ' Curve 3 200Hz
+            Case Curve_3_200Hz ' Curve 3 200Hz
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1747,7 +1740,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 8 ' 400S 200Hz
+            Case P400S_200Hz ' 400S 200Hz
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1765,7 +1758,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 9 ' 400S 600Hz
+            Case P400S_600Hz ' 400S 600Hz
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1783,7 +1776,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 10 ' 400S+ 1kHz
+            Case P400S_1000Hz ' 400S+ 1kHz
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1801,7 +1794,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 11 ' Force 2 PLUS 1kHz
+            Case Force_2_1000Hz ' Force 2 PLUS 1kHz
                 OptionList(1) = False
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1819,7 +1812,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 12 ' Force 3 PLUS 1kHz
+            Case Force_3_1000Hz ' Force 3 PLUS 1kHz
                 OptionList(1) = False
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1837,7 +1830,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 13 ' Curve 3 PLUS 1kHz
+            Case Curve_3_1000Hz ' Curve 3 PLUS 1kHz
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1855,7 +1848,7 @@ Public Class XPVn_Support
                 OptionList(15) = False
                 OptionList(16) = False
 
-            Case 14 ' 400S++ 1kHz (Dual Belt)
+            Case P400S_1000Hz_XPV8 ' 400S++ 1kHz (Dual Belt)
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1873,7 +1866,7 @@ Public Class XPVn_Support
                 OptionList(15) = True
                 OptionList(16) = False
 
-            Case 15 ' Force2+ 1kHz
+            Case Force_2_1000Hz_XPV8 ' Force2+ 1kHz
                 OptionList(1) = False
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1891,7 +1884,7 @@ Public Class XPVn_Support
                 OptionList(15) = True
                 OptionList(16) = False
 
-            Case 16 ' Force3+ 1kHz
+            Case Force_3_1000Hz_XPV8 ' Force3+ 1kHz
                 OptionList(1) = False
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1909,7 +1902,7 @@ Public Class XPVn_Support
                 OptionList(15) = True
                 OptionList(16) = False
 
-            Case 17 ' Curve3+ 1kHz
+            Case Curve_3_1000Hz_XPV8 ' Curve3+ 1kHz
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = True
@@ -1927,7 +1920,7 @@ Public Class XPVn_Support
                 OptionList(15) = True
                 OptionList(16) = False
 
-            Case 1 ' Custom Selection
+            Case CustomSelection ' Custom Selection
                 OptionList(1) = True
                 OptionList(2) = True
                 OptionList(3) = False
@@ -1966,25 +1959,25 @@ Public Class XPVn_Support
         '        - 2 - UNCONFIGURED
         '        - 1 - TAMPERED = INCORRECT SETTINGS
         ' *** IF IT IS RECOGNISED AS AN XPV6 ***
-        Dim Resp As Integer = - 6 ' Set the error to unexpected...
+        Dim Resp As Integer = DeviceError ' Set the error to unexpected...
         If XPV6Found Then
             Select Case XPV6Type
                 Case 3
-                    Resp = 3
+                    Resp = XPV6KMS
                 Case 4
-                    Resp = 4
+                    Resp = XPV6BMS
                 Case Else
-                    Resp = 2
+                    Resp = XPV6
             End Select
         Else ' Device was not XPV6
             If USBDisconnection Then
-                Resp = - 3 ' DISCONNECTED
+                Resp = Disconnection ' DISCONNECTED
             ElseIf Not XPVnFound Then
-                Resp = - 5 ' RETURN ERROR
+                Resp = NotFound ' RETURN ERROR
             ElseIf XPVnNotConfigured Then
-                Resp = - 2 ' UNCONFIGURED
+                Resp = NotInitialised ' UNCONFIGURED
             ElseIf IllegalWrite Then
-                Resp = - 1 ' TAMPERED = INCORRECT SETTINGS
+                Resp = UnAuthorisedChange ' TAMPERED = INCORRECT SETTINGS
             Else
                 ' The tests below are checked in turn, and a later match overwrites an earlier
                 ' one. Each mirrors a SelectSystem preset: options 1 on, 8 off, 9 off, 13 on, 14
@@ -1993,26 +1986,26 @@ Public Class XPVn_Support
                 If PreProg Then ' POSSIBLE FACTORY OR TAMPERED ERROR
 
                     ' Default To XPV7 Returns
-                    If OptionList(1) = True And OptionList(8) = False And OptionList(9) = False And OptionList(13) = True And OptionList(14) = False And OptionList(15) = False Then Resp = 7
-                    If OptionList(1) = True And OptionList(8) = False And OptionList(9) = False And OptionList(13) = True And OptionList(14) = True And OptionList(15) = False Then Resp = 13
-                    If OptionList(1) = True And OptionList(8) = False And OptionList(9) = False And OptionList(13) = True And OptionList(14) = True And OptionList(15) = True Then Resp = 17
+                    If OptionList(1) = True And OptionList(8) = False And OptionList(9) = False And OptionList(13) = True And OptionList(14) = False And OptionList(15) = False Then Resp = Curve_3_200Hz
+                    If OptionList(1) = True And OptionList(8) = False And OptionList(9) = False And OptionList(13) = True And OptionList(14) = True And OptionList(15) = False Then Resp = Curve_3_1000Hz
+                    If OptionList(1) = True And OptionList(8) = False And OptionList(9) = False And OptionList(13) = True And OptionList(14) = True And OptionList(15) = True Then Resp = Curve_3_1000Hz_XPV8
                     ' XPV7
-                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = False And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = 5
-                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = False Then Resp = 11
-                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = True Then Resp = 15
+                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = False And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = Force_2_200Hz
+                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = False Then Resp = Force_2_1000Hz
+                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = True Then Resp = Force_2_1000Hz_XPV8
 
-                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = True And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = 6
-                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = True And OptionList(13) = False And OptionList(14) = True And OptionList(15) = False Then Resp = 12
-                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = True And OptionList(13) = False And OptionList(14) = True And OptionList(15) = True Then Resp = 16
+                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = True And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = Force_3_200Hz
+                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = True And OptionList(13) = False And OptionList(14) = True And OptionList(15) = False Then Resp = Force_3_1000Hz
+                    If OptionList(1) = False And OptionList(8) = False And OptionList(9) = True And OptionList(10) = True And OptionList(13) = False And OptionList(14) = True And OptionList(15) = True Then Resp = Force_3_1000Hz_XPV8
 
                     ' XPV8
-                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(12) = False And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = 8
-                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(12) = True And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = 9
+                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(12) = False And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = P400S_200Hz
+                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(12) = True And OptionList(13) = False And OptionList(14) = False And OptionList(15) = False Then Resp = P400S_600Hz
 
-                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = False Then Resp = 10
-                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = True Then Resp = 14
+                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = False Then Resp = P400S_1000Hz
+                    If OptionList(1) = True And OptionList(8) = True And OptionList(9) = False And OptionList(13) = False And OptionList(14) = True And OptionList(15) = True Then Resp = P400S_1000Hz_XPV8
                 End If
-                If IllegalWrite Then Resp = - 1 ' TAMPERED = INCORRECT SETTINGS
+                If IllegalWrite Then Resp = UnAuthorisedChange ' TAMPERED = INCORRECT SETTINGS
             End If
         End If
         Return (Resp)
@@ -2024,14 +2017,14 @@ Public Class XPVn_Support
     ''' </summary>
     Public Sub SendDataToXPVn(ByVal OutputString As String)
         ' *** IF A WRITE COMMAND FAILS, RETURN RESET CALL IMMEDIATELY ***
-        If Device = - 5 Then
+        If Device = NotFound Then
             ' ACTUAL COMMAND IS DUMPED IF MORE THAN 1 RESTARTS
-            If RestartCounter < 0 Then XPVn(255, DeviceBaudRate)
+            If RestartCounter < 0 Then XPVn(ForceHardwareReset, DeviceBaudRate)
             USB_write(OutputString)
-            LogData(True, OutputString)
+            LogData(TxD, OutputString)
         Else ' Send expected data to the device
             USB_write(OutputString)
-            LogData(True, OutputString)
+            LogData(TxD, OutputString)
         End If
     End Sub
     Public Sub LogData(ByVal Direction As Boolean, ByRef Strng As String)
@@ -2044,7 +2037,7 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         If LoggingFlag = False Then Exit Sub
         ' Only outgoing data is logged; a False Direction adds nothing.
-        If Direction = True Then LogString += (ShowTxD + ShowTransmittedData(Strng))
+        If Direction = TxD Then LogString += (ShowTxD + ShowTransmittedData(Strng))
     End Sub
     ''' <summary>
     ''' Example: "A", then Chr(200), then a carriage return gives "A&lt;0xC8&gt;&lt;cr&gt;".
@@ -2098,7 +2091,7 @@ Public Class XPVn_Support
         If XPV6Found Then
             ' While Run_Flag is True, no XPV6 byte command is forwarded from here.
             If Not Run_Flag Then
-                If Function_Type >= 192 And Function_Type < 207 Then
+                If Function_Type >= XPStop And Function_Type < XPReqsysinfo Then
                     XPV6Command(Function_Type, LocalBaudRate)
                 Else
                     If Function_Type >= 193 And Function_Type < 200 Then XPV6Command(Function_Type, LocalBaudRate)
@@ -2108,7 +2101,7 @@ Public Class XPVn_Support
         End If
 
         '****************************************************************
-        If Function_Type <> 90 And (Function_Type < 192 Or Function_Type > 206) Then
+        If Function_Type <> UpdateDA And (Function_Type < XPStop Or Function_Type > XPNotUsed) Then
             ' Code 90 carries the D/A value in LocalBaudRate, and the XPV6 commands 192 to 206
             ' their data, so these skip reopening the port and leave DeviceBaudRate alone.
             Open_USB_Device(LocalBaudRate)
@@ -2123,13 +2116,13 @@ Public Class XPVn_Support
 
         If USBDisconnection Then
             Select Case Function_Type
-                Case 70
+                Case SequenceComplete
                     WaitFor_mS(10)
                     Exit Sub
             End Select
         End If
         Select Case Function_Type
-            Case 90 ' *** SET ANALOGUE OUTPUT DATA ***
+            Case UpdateDA ' *** SET ANALOGUE OUTPUT DATA ***
                 Read_Function = 90
                 ' Str$ puts a leading space before a positive number, which Trim$ removes. For
                 ' example, 2048 is sent as XPVnSendDAdata, then "2048", then a carriage return.
@@ -2138,10 +2131,10 @@ Public Class XPVn_Support
                 'Wait between checks
                 If Not Run_Flag Then WaitFor_mS(50)
 
-            Case 70 ' *** STANDBY REQUEST ***
+            Case SequenceComplete ' *** STANDBY REQUEST ***
                 WaitFor_mS(10)
 
-            Case 10
+            Case ReadSystemInfo
                 ' *** REQUEST SYSTEM INFORMATION ***
                 InitialisationTryCounter = InitialisationTryCounter + 1
                 Read_PCB_Info = True
@@ -2155,42 +2148,42 @@ Public Class XPVn_Support
                 ' *****************************************
                 RestartCounter = RestartCounter - 1
                 ' The reply is parsed by state 10 when this wait ends.
-                WaitFor_mS(600)
+                WaitFor_mS(DELAY600MS)
 
-            Case 20
+            Case ReadCalInfo
                 ' *** REQUEST CALIBRATION INFORMATION ***
                 GotXPV7CalInfo = False
                 SendDataToXPVn(XPVnReadCalInfo)
-                WaitFor_mS(600)
+                WaitFor_mS(DELAY600MS)
 
-            Case 30
+            Case TachoReset
                 ' *** XPVn RESET THE TACHO PULSE COUNTER ***
                 SendDataToXPVn(XPVnTachoReset)
                 WaitFor_mS(50)
 
-            Case 80
+            Case ForceBurnOutTest
                 ' *** LOAD ANALOGUE OUTPUT ***
                 SendDataToXPVn(XPVnBurnOutTest)
                 WaitFor_mS(500)
 
                 '**********************************************
-            Case 25 ' *** REQUEST AWAKE STATUS ***
+            Case IsXPVnAwake ' *** REQUEST AWAKE STATUS ***
                 AutoCheckOfXPV7 = False
                 SendDataToXPVn(XPVnIsItAwake)
                 WaitFor_mS(50)
 
-            Case 81 ' *** BURN TEST OPERATION ***
+            Case BurnOutOn ' *** BURN TEST OPERATION ***
                 SendDataToXPVn(XPVnBurnOutOn)
                 WaitFor_mS(50)
 
-            Case 42 ' *** SET SAMPLE LIMIT ***
+            Case SetSampleLimit ' *** SET SAMPLE LIMIT ***
                 SendDataToXPVn(XPVnSampleLimit)
                 WaitFor_mS(50)
 
             ' ResetDeviceFlags sets Device to -5 and clears the identity strings, PCB_Options and
             ' the resource table flag, so everything must be read again. Read_Function stays 255,
             ' so the next tick continues the reset pulse in ServiceUSBReadDelay.
-            Case 255
+            Case ForceHardwareReset
                 ' *** COLD BOOT RESTART AT SET BAUD RATE ***
                 ' HAS RETURNED ERROR - DO A HARD RESET
                 ResetDeviceFlags()
@@ -2199,7 +2192,7 @@ Public Class XPVn_Support
                 USB_Reset_Line(True)
                 WaitFor_mS(200)
 
-            Case 252 ' When Closing USB, stops the timer without reponse if function is executed after close ...
+            Case ForceResetHold ' When Closing USB, stops the timer without reponse if function is executed after close ...
                 Read_Function = 252
                 ResetDeviceFlags()
                 ' The line is driven False and the port closed. State 252 does not re-arm the
@@ -2210,21 +2203,21 @@ Public Class XPVn_Support
                 Purge(0)
                 Close_USB_Port()
 
-            Case 50 ' *** REQUEST EEPROM READ ***
+            Case EEPROMRead ' *** REQUEST EEPROM READ ***
                 ' The block counter restarts at 0 and the state is set to 51, so the reply handler
                 ' stores the first block at EEDATA(0).
                 EEBLOCK = 0
-                Read_Function = 51
+                Read_Function = EEPROMReading
                 SendDataToXPVn(XPVnEEPROMRead)
                 WaitFor_mS(50)
 
-            Case 51 ' *** REQUEST EEPROM READ CONTENTS ***
+            Case EEPROMReading ' *** REQUEST EEPROM READ CONTENTS ***
                 ' 16 blocks of 256 bytes. After the last one the state moves to 52 without a
                 ' further request.
                 If EEBLOCK < 16 Then
                     SendDataToXPVn(XPVnEEPROMReading)
                 Else
-                    Read_Function = 52
+                    Read_Function = EEReadAll
                 End If
             Case Else
         End Select
@@ -2242,14 +2235,14 @@ Public Class XPVn_Support
         Dim ChannelNum As Integer = 0
         ' XPdata above 255 carries a channel in its high byte: 0x0305 sends channel 3 with data 5.
         ' XPdata must stay within 0 to 65535, or Convert.ToByte below throws OverflowException.
-        If XPdata > 255 Then ChannelNum = XPdata \ 256 : XPdata = (XPdata And 255) ' Seperate Channel and new data
+        If XPdata > 255 Then ChannelNum = XPdata \ 256 : XPdata = (XPdata And BYTEMASK) ' Seperate Channel and new data
         Read_Function = XPCommand
         Purge(1)
         Purge(2)
 
         If USBDisconnection Then
             Select Case XPCommand
-                Case 70
+                Case SequenceComplete
                     WaitFor_mS(10)
                     Exit Sub
             End Select
@@ -2258,16 +2251,16 @@ Public Class XPVn_Support
         'Lets depending on the command decide what to do
         Select Case XPCommand
 
-            Case 70 ' *** STANDBY REQUEST ***
+            Case SequenceComplete ' *** STANDBY REQUEST ***
                 WaitFor_mS(10)
 
             ' Single-byte commands. XPdata is ignored.
-            Case 192 To 193, 196 To 202 ' With No Channel
+            Case XPStop To XPGetSwitchStateAndTime, XPBuzzerOn To XPStopWithoutTimerReset ' With No Channel
                 ' *** STOP-IPDS/LOAD-IPDS/BUZZER-ON/BUZZER-OFF/RESET-TIMER/SET-BUZZER-ON-AUTO/START-IPDS/CLEAR BUFFER/READ BUFFER/SET A2D EXTERN***
                 SendDataToXPVn(Chr(Convert.ToByte(XPCommand)))
                 If Not Run_Flag Then WaitFor_mS(100)
 
-            Case 194 To 195, 203 To 205 ' With Channel OR No Channel
+            Case XPBuzzerControl To XPBuzzerDuration, XPdaout To XPADControlBits ' With Channel OR No Channel
                 ' *** REQUEST SWITCH AND TIMER STATES/SET ANALOGUE OUTPUT/IS DEVICE ATTACHED/SET BUZZER DURATION/SET D_TO_A CHANNEL ENABLES ***
                 If ChannelNum = 0 Then
                     ' Two bytes when no channel was packed in, three when one was. For example,
@@ -2294,13 +2287,13 @@ Public Class XPVn_Support
 
         Select Case Dcode
 
-            Case 2 To 4 ' XPV6 KMS/BMS
+            Case XPV6 To XPV6BMS ' XPV6 KMS/BMS
                 Resp = Model(1)
-            Case 5 To 13
+            Case Force_2_200Hz To Curve_3_1000Hz
                 Resp = Model(2)
             ' Codes 14 to 17 are exactly the presets with option 15, the XPV8 flag, on. Code 1 and
             ' unknown codes give "ERROR".
-            Case 14 To 17
+            Case P400S_1000Hz_XPV8 To Curve_3_1000Hz_XPV8
                 Resp = Model(3)
         End Select
         Return (Resp)
@@ -2316,15 +2309,15 @@ Public Class XPVn_Support
 
         ' Text before the first comma: "Force 2, 200Hz" gives "Force 2".
         Select Case Dcode
-            Case 2 To 17
+            Case XPV6 To ProductNumber
                 'Circuit Board is Known?
                 Resp = StringToChar(ProductName(Dcode), ",")
                 ' *** COMMENTS ON UN-KNOWN CONNECTION ***
-            Case - 5
+            Case NotFound
                 Resp = "NO USB DEVICE FOUND"
-            Case - 4
+            Case Connected
                 Resp = "USB DEVICE CONNECTED"
-            Case - 3
+            Case Disconnection
                 Resp = "USB DEVICE DISCONNECTED"
         End Select
         Return (Resp)
@@ -2340,36 +2333,36 @@ Public Class XPVn_Support
         ' Set fail message to Bad Data or Illegal
         Dim Resp As String = BadData
         Select Case DCode
-            Case - 6
+            Case DeviceError
                 Resp = "UNEXPECTED ERROR"
-            Case - 5
+            Case NotFound
                 Resp = "DEVICE NOT FOUND"
-            Case - 4
+            Case Connected
                 Resp = "DEVICE CONNECTED"
-            Case - 3
+            Case Disconnection
                 Resp = "DEVICE DISCONNECTED"
 
                 ' *** IF A KNOWN DEVICE HAS NOT BEEN CONFIGURED - ERROR ***
-            Case - 2
+            Case NotInitialised
                 If Not OptionList(15) Then
                     Resp = Model(2) & " UNCONFIGURED"
                 Else
                     Resp = Model(3) & " UNCONFIGURED"
                 End If
-            Case - 1 ' TAMPERED NOT XPVn
+            Case UnAuthorisedChange ' TAMPERED NOT XPVn
                 Resp = "SETTINGS INCORRECT"
-            Case 0 ' Undefined or reserved
+            Case UndefinedProduct ' Undefined or reserved
                 Resp = "UNDEFINED PRODUCT"
-            Case 1 ' Custom code
+            Case CustomSelection ' Custom code
                 Resp = "CUSTOM SELECTION"
-            Case 2 To 17
+            Case XPV6 To ProductNumber
                 Resp = ProductName(DCode)
             Case Else
                 Resp = "UNDEFINED PRODUCT"
         End Select
         Return(Resp)
     End Function
-    Public Function GetDeviceName(ByVal FunctionCode As Integer) As String
+    Public Function GetDeviceName(ByVal Dcode As Integer) As String
         ' *************************************************************************************************************
         ' PURPOSE: To return the full name of an XPV device within a ToolStrip menu item.
         ' INPUT: The device code, connection status/error as an integer.
@@ -2379,20 +2372,20 @@ Public Class XPVn_Support
         Dim Resp As String = Model(1)
 
         ' *** CHECK IF THERE ARE COMMENTS ON UN-KNOWN CONNECTION ***
-        If FunctionCode < - 5 Then
-            Resp = DeviceToProduct(FunctionCode)
+        If Dcode < NotFound Then
+            Resp = DeviceToProduct(Dcode)
             Return (Resp)
         End If
 
         ' *** CHECK IF THERE IS A SPECIFIED DEVICE NAME ***
-        If FunctionCode >= 2 Then
-            Resp = ProductName(FunctionCode)
-            If FunctionCode <> 1 Then
-                If FunctionCode > 4 Then
+        If Dcode >= XPV6 Then
+            Resp = ProductName(Dcode)
+            If Dcode <> 1 Then
+                If Dcode > XPV6BMS Then
                     ' "Force 2, 200Hz" becomes "Force 2  200Hz TREADMILL"; the space after the
                     ' comma is kept, giving two. Codes 8, 9, 10 and 14 get "PLATFORM" instead.
-                    Resp = StringToChar(ProductName(FunctionCode), ",") & " " & StringAfterChar(ProductName(FunctionCode), ",")
-                    If (FunctionCode = 8) Or (FunctionCode = 9) Or (FunctionCode = 10) Or (FunctionCode = 14) Then
+                    Resp = StringToChar(ProductName(Dcode), ",") & " " & StringAfterChar(ProductName(Dcode), ",")
+                    If (Dcode = P400S_200Hz) Or (Dcode = P400S_600Hz) Or (Dcode = P400S_1000Hz) Or (Dcode = P400S_1000Hz_XPV8) Then
                         Resp &= " PLATFORM"
                     Else
                         Resp &= " TREADMILL"
@@ -2402,11 +2395,11 @@ Public Class XPVn_Support
         End If
 
         ' AND UNCONFIGURED WHEN READ FROM THE EEPROM
-        If FunctionCode = - 5 Then Resp = "NO USB DEVICE FOUND" ' Unknown Device
-        If FunctionCode = - 4 Then Resp = "USB DEVICE CONNECTED" ' Undefined device
-        If FunctionCode = - 3 Then Resp = "USB DEVICE DISCONNECTED" ' USB Disconnected
+        If Dcode = NotFound Then Resp = "NO USB DEVICE FOUND" ' Unknown Device
+        If Dcode = Connected Then Resp = "USB DEVICE CONNECTED" ' Undefined device
+        If Dcode = Disconnection Then Resp = "USB DEVICE DISCONNECTED" ' USB Disconnected
 
-        If FunctionCode = - 2 Then
+        If Dcode = NotInitialised Then
             If Not OptionList(15) Then
                 Resp = Model(2) & " UNCONFIGURED"
             Else
@@ -2500,13 +2493,13 @@ Public Class XPVn_Support
         End Select
         Return (Chr(Resp))
     End Function
-    Public Function ShowXPVnStatus(ByVal Logical As Boolean, ByVal FunctionCode As Integer, ByVal ShowUSBRate As Boolean) As String
+    Public Function ShowXPVnStatus(ByVal Found As Boolean, ByVal Dcode As Integer, ByVal ShowUSBRate As Boolean) As String
         ' *************************************************************************************************************
         ' PURPOSE: To compose the status heading of the connected interface unit.
         ' *************************************************************************************************************
         Dim Resp As String = Trim(HeadingMsg)
-        If Logical Then
-            If FunctionCode > 4 Then
+        If Found Then
+            If Dcode > XPV6BMS Then
                 ' Ten characters is the XPV7/XPV8 serial length. Anything else is shown with the
                 ' raw SerialNumber and an error mark.
                 If GetSerialNumber(True).Length = 10 Then
@@ -2515,14 +2508,14 @@ Public Class XPVn_Support
                     Resp = Resp & " -- [Model: " & GetModelNumber() & " Version: " & GetVersionNumber() & " S/N: " & SerialNumber & " <- Error]"
                 End If
             End If
-            If FunctionCode >= 2 And FunctionCode < 5 Then Resp = Resp & " -- [Model: " & GetModelNumber() & " Version: " & GetVersionNumber() & " S/N: " & GetSerialNumber(True) & "]"
+            If Dcode >= XPV6 And Dcode < Force_2_200Hz Then Resp = Resp & " -- [Model: " & GetModelNumber() & " Version: " & GetVersionNumber() & " S/N: " & GetSerialNumber(True) & "]"
         Else
-            If FunctionCode = -5 Then Resp = Resp & " -- Interface Unit [NOT FOUND] -- [USB Data Rate: " & GetBaudRate() & "]"
-            If FunctionCode = -4 Then Resp = Resp & " -- Interface Unit [CONNECTED] -- [Trying USB Data Rate: " & GetBaudRate() & "]"
-            If FunctionCode = -3 Then Resp &= " -- Interface Unit [DISCONNECTED]"
+            If Dcode = NotFound Then Resp = Resp & " -- Interface Unit [NOT FOUND] -- [USB Data Rate: " & GetBaudRate() & "]"
+            If Dcode = Connected Then Resp = Resp & " -- Interface Unit [CONNECTED] -- [Trying USB Data Rate: " & GetBaudRate() & "]"
+            If Dcode = Disconnection Then Resp &= " -- Interface Unit [DISCONNECTED]"
         End If
         ' Code -4 already shows the rate being tried, so it is not added twice.
-        If ShowUSBRate And Not (FunctionCode = -4) Then Resp = Resp & " -- [USB Data Rate: " & GetBaudRate() & "]"
+        If ShowUSBRate And Not (Dcode = Connected) Then Resp = Resp & " -- [USB Data Rate: " & GetBaudRate() & "]"
         Return (Resp)
     End Function
     ''' <summary>
@@ -2535,7 +2528,7 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         Dim Resp As String = ""
         Dim I As Integer, GoToNo As Integer
-        If Not OptionList(16) Then GoToNo = 16 Else GoToNo = 31
+        If Not OptionList(16) Then GoToNo = MaxXPV7Option Else GoToNo = MaxOption
         For I = 1 To GoToNo
             Resp += SetOption(I, OptionList(I))
         Next I
@@ -2604,11 +2597,11 @@ Public Class XPVn_Support
         NewADSettings = True ' data has now been read
         ADSettingsString = Trim(ReadBlock)
 
-        Dim Goto4 As Integer
+        Dim LastChannel As Integer
         ' GetOption reads the raw PCB_Options string, not OptionList.
-        If Not GetOption(9) Then Goto4 = 3 Else Goto4 = 4
+        If Not GetOption(9) Then LastChannel = 3 Else LastChannel = 4
 
-        For I1 = 0 To Goto4
+        For I1 = 0 To LastChannel
             If Not TestOffsetXPV7(StringToChar(Trim(ReadBlock), ",")) Then
                 Resp = False
                 Exit Function ' Once one is wrong then all wrong
@@ -2814,7 +2807,7 @@ Public Class XPVn_Support
         Dim GoToNo As Integer
         ' The choice between 16 and 31 entries uses OptionList(16) as it stood before this pass.
         ' The pass itself may change that entry.
-        If Not OptionList(16) Then GoToNo = 16 Else GoToNo = 31
+        If Not OptionList(16) Then GoToNo = MaxXPV7Option Else GoToNo = MaxOption
         If PCB_Options.Length < GoToNo Then Exit Function
 
         ' *** RUN THROUGH EACH OF THE POSSIBLE DEVICE OPTIONS ***
@@ -2834,33 +2827,33 @@ Public Class XPVn_Support
         ' NOTES: The device options are specified in terms of a code list built by the firmware writers.
         ' *************************************************************************************************************
         Dim RetVal As Boolean = False
-        Dim TopByte As Integer
+        Dim CharCode As Integer
         ' Decodes the character at position Index. Its state is stored in OptionList at the index
         ' the character itself encodes, not at Index: "A" sets OptionList(6) to False wherever it
         ' sits in the string. A character outside the valid ranges leaves OptionList unchanged and
         ' returns False.
-        TopByte = Asc(PCB_Options.Substring(Index - 1, 1))
+        CharCode = Asc(PCB_Options.Substring(Index - 1, 1))
         ' *** CHECK IF THE OPTION CHARACTER IS WITHIN THE VALID RANGES ***
-        If TopByte < 48 Then Exit Function ' Fail
-        If (TopByte > 57) And (TopByte < 65) Then Exit Function ' Fail
-        If (TopByte > 90) And (TopByte < 97) Then Exit Function ' Fail
-        If TopByte > 122 Then Exit Function
-        If TopByte > 64 Then TopByte -= 7
-        If TopByte >= 97 - 7 Then TopByte -= 6 ' a lower-case letter, 97 and up before the 7 above
-        Select Case TopByte
+        If CharCode < 48 Then Exit Function ' Fail
+        If (CharCode > 57) And (CharCode < 65) Then Exit Function ' Fail
+        If (CharCode > 90) And (CharCode < 97) Then Exit Function ' Fail
+        If CharCode > 122 Then Exit Function
+        If CharCode > 64 Then CharCode -= 7
+        If CharCode >= 97 - 7 Then CharCode -= 6 ' a lower-case letter, 97 and up before the 7 above
+        Select Case CharCode
             Case 50
-                TopByte = 51
+                CharCode = 51
             Case 51
-                TopByte = 50
+                CharCode = 50
         End Select
         ' Inverse of SetOption's 2 * Index + 46. "Z" gives 83, then (83 - 46) \ 2 = 18. "0" gives
         ' 48, then 1. "3" gives 50 after the swap, then 2.
-        Dim Doub As Integer = (TopByte - 46) \ 2
-        If Doub > PCB_Options.Length Then Return (False) ' FAIL RETURN
+        Dim OptionIndex As Integer = (CharCode - 46) \ 2
+        If OptionIndex > PCB_Options.Length Then Return (False) ' FAIL RETURN
         'OPTION LIST(1) IS DEFINED AS INDEX 1 WHERE 0 IS SCRAP SO START AT 1
         RetVal = False
-        If TopByte Mod 2 <> 0 Then RetVal = True
-        OptionList(Doub) = RetVal
+        If CharCode Mod 2 <> 0 Then RetVal = True
+        OptionList(OptionIndex) = RetVal
         RetVal = True
         Return (RetVal)
     End Function
@@ -2937,9 +2930,9 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         Dim Resp As String = "" ' Assume lack of capability...
 
-        If (Dcode >= 2) And (Dcode < 5) Then Resp = Manuf(1)
-        If (Dcode > 4) And (Dcode < 14) Then Resp = Manuf(2)
-        If (Dcode > 13) And (Dcode < 18) Then Resp = Manuf(3)
+        If (Dcode >= XPV6) And (Dcode < Force_2_200Hz) Then Resp = Manuf(1)
+        If (Dcode > XPV6BMS) And (Dcode < P400S_1000Hz_XPV8) Then Resp = Manuf(2)
+        If (Dcode > Curve_3_1000Hz) And (Dcode < MaxDevice) Then Resp = Manuf(3)
 
         Return (Resp)
     End Function
@@ -3083,8 +3076,7 @@ Public Class XPVn_Support
         ' INPUT: Target string to evaluate and numstr
         ' OUTPUT: True if valid, otherwise False.
         ' *************************************************************************************************************
-        Dim Tested As Boolean, Retval As Boolean, I As Integer
-        Tested = False
+        Dim RetVal As Boolean, I As Integer
         RetVal = False
         For I = 1 To 16
             If NumStr = Offset_to_XPV7(I) Then RetVal = True : Exit For
@@ -3102,8 +3094,7 @@ Public Class XPVn_Support
         'INPUT: Target string to evaluate and numstr
         'OUTPUT: True if valid, otherwise False.
         ' *************************************************************************************************************
-        Dim Tested As Boolean, Retval As Boolean, I As Integer
-        Tested = False
+        Dim RetVal As Boolean, I As Integer
         RetVal = False
         For I = 1 To 8
             If NumStr = Gain_to_XPV7(I) Then RetVal = True : Exit For
@@ -3118,8 +3109,7 @@ Public Class XPVn_Support
         ' INPUT: Target string to evaluate and numstr
         ' OUTPUT: True if valid, otherwise False.
         ' *************************************************************************************************************
-        Dim Tested As Boolean, Retval As Boolean, I As Integer
-        Tested = False
+        Dim RetVal As Boolean, I As Integer
         RetVal = False
         For I = 1 To 11
             If NumStr = Sample_to_XPV7(I) Then RetVal = True : Exit For
@@ -3162,10 +3152,10 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         Dim Resp As Integer = 0
         ' Two data bytes per enabled channel: flags 0x0F give 8, 0x05 give 4.
-        If (Flags And 1) = 1 Then Resp += 2
-        If (Flags And 2) = 2 Then Resp += 2
-        If (Flags And 4) = 4 Then Resp += 2
-        If (Flags And 8) = 8 Then Resp += 2
+        If (Flags And XPCH1) = XPCH1 Then Resp += 2
+        If (Flags And XPCH2) = XPCH2 Then Resp += 2
+        If (Flags And XPCH3) = XPCH3 Then Resp += 2
+        If (Flags And XPCH4) = XPCH4 Then Resp += 2
         Return (Resp)
     End Function
     '#######################################################################################
@@ -3189,7 +3179,7 @@ Public Class XPVn_Support
         ' *************************************************************************************************************
         Dim Resp As Boolean = True
         If XPV6Found = True Then
-            If XPV6IdBytes(1) = &HDF Then
+            If XPV6IdBytes(1) = XPId Then
                 ' *** TEST VERSION NUMBER DATA ***
                 If (TestDigits(CByte(XPV6IdBytes(2) \ 16), 0, 9) = False) Or (TestDigits(CByte(XPV6IdBytes(2) And 15), 0, 9) = False) Then Resp = False
             End If
