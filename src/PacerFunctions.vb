@@ -553,7 +553,6 @@ Module PacerFunctions
             SmoothDistance(SampleCount, smoothdat, SampleRate, velocityfiltercutoff)
         End If
 
-        interval = 1 / SampleRate
 
         For i = 0 To (SampleCount - 1) Step 1
             ' Velocity is a central difference over one sample on each side, taken back to metres
@@ -577,7 +576,7 @@ Module PacerFunctions
         ' acceleration pass; other types keep the hforce already in the array. Example:
         ' acceleration 0.5, totalinertia 34 and friction 35 give 52.
         For i = 0 To SampleCount - 1 Step 1
-            If treadmilltype = 2 Then
+            If treadmilltype = curve3 Then
                 hforce(i) = acceleration(i) * totalinertia + friction
                 If hforce(i) = 0 Then hforce(i) = 0
             End If
@@ -600,16 +599,14 @@ Module PacerFunctions
     ''' Every False from SetBrake is reported, including demo mode and devices without output.
     ''' </summary>
     Public Sub AdjustBrakeSetting(ByVal setting As Single)
-        Dim received As Boolean = False
-        received = SetBrake(setting)
-        If received = False Then
+        If Not SetBrake(setting) Then
             ReportStatus("ERROR: Unable to set brake")
         End If
     End Sub
 
     Public Function SetBrake(ByVal brakeperc As Single) As Boolean
         Dim status As Integer = 0
-        Dim xpvn_support As XPVn_Support = New XPVn_Support()
+        Dim TheDevice As XPVn_Support = New XPVn_Support()
 
         ' DtoAValue is recorded before the demo check, so the requested setting is kept even when
         ' nothing is sent.
@@ -621,12 +618,12 @@ Module PacerFunctions
         End If
 
         'call the auxiliary library function which sets the brake
-        If Device = 5 Or Device = 6 Or Device = 11 Or Device = 12 Or Device = 15 Or Device = 16 Then
-            status = xpvn_support.DAoutput(brakeperc)
+        If Device = Force_2_200Hz Or Device = Force_3_200Hz Or Device = Force_2_1000Hz Or Device = Force_3_1000Hz Or Device = Force_2_1000Hz_XPV8 Or Device = Force_3_1000Hz_XPV8 Then
+            status = TheDevice.DAoutput(brakeperc)
         End If
 
         ' Only a return value of 2 from DAoutput counts as success.
-        If status = 2 Then
+        If status = DAWritten Then
             Return True
         End If
         Return False
@@ -686,7 +683,6 @@ Module PacerFunctions
         End If
         Dim i As Integer
         Dim count As Integer = 0
-        sum = 0
 
         ' Same inclusive window as AverageHForce.
         For i = (SampleCount - (SampleRate * averagetime)) To SampleCount Step 1
@@ -757,17 +753,12 @@ Module PacerFunctions
     End Sub
 
     Public Sub RealtimeGaitMeasures()
-        Static flighttimer As Single
-        Static stepdetected As Boolean
         Static doublesupx As Long
-        Static leftsupx As Long, rightsupx As Long
-        Static leftstrike As Boolean, rightstrike As Boolean, walking As Boolean
-        Static leftdistance0 As Single, leftdistance1 As Single, leftvforcemax As Single, rightvforcemax As Single
-        Static vforcemax As Single, vforcemin As Single
+        Static vforcemax As Single
         Static vforcemax1 As Single, vforcemax2 As Single, vforcemax3 As Single, vforcemax4 As Single
-        Static leftmaxstrike As Long, leftminstrike As Long, rightmaxstrike As Long, rightminstrike As Long
+        Static rightstrikex As Long, leftstrikex As Long, righttoeoffx As Long, lefttoeoffx As Long
         Static rightsuppx As Long, leftsuppx As Long, rightvforcemaxx As Long, leftvforcemaxx As Long
-        Static rightdistance1 As Single, rightdistance0 As Single
+        Static lefttorightdistance As Single, righttoleftdistance As Single
 
         ' This flight value is replaced from the support flags later in the same call, except when
         ' the reset branch exits first.
@@ -784,7 +775,7 @@ Module PacerFunctions
         If vforce4(SampleCount) > vforcemax4 Then vforcemax4 = vforce4(SampleCount)
 
         Dim leftsupptime As Long, rightsupptime As Long
-        Dim leftdistance2 As Single, rightdistance2 As Single
+        Dim leftvforcepeak As Single, rightvforcepeak As Single
         ' This early exit also means SampleCount is at least 6 below, so the look-back to
         ' SampleCount - 6 stays inside the arrays.
         If SampleCount <= 5 Then
@@ -798,10 +789,10 @@ Module PacerFunctions
             RealTimeGait.stepsreset = 0
             RealTimeGait.totalsteps = 0
             RealTimeGait.prevtotalsteps = 0
-            leftminstrike = 0
-            rightminstrike = 0
-            leftmaxstrike = 0
-            rightmaxstrike = 0
+            leftstrikex = 0
+            lefttoeoffx = 0
+            rightstrikex = 0
+            righttoeoffx = 0
             leftsuppx = 0
             rightsuppx = 0
             leftvforcemaxx = 0
@@ -820,7 +811,7 @@ Module PacerFunctions
             If ((SampleCount - 4 - rightsuppx) / SampleRate > 0.2) And (SampleCount - 4 - leftsuppx) / SampleRate > 0.2 Then
                 ' At 1000 Hz the gap is 200 samples, measured from both the last left and the last
                 ' right event, so one impact is not counted for both sides.
-                leftmaxstrike = SampleCount - 4
+                rightstrikex = SampleCount - 4
             End If
         End If
         ' Mirror of the test above on vforce2, which must be above vforce3.
@@ -830,7 +821,7 @@ Module PacerFunctions
         vforce2(SampleCount) > vforce3(SampleCount) Then
             'this is an increase to above 30 newtons
             'the time interval between strikes must be greater than 200 ms
-            If ((SampleCount - 4 - leftsuppx) / SampleRate > 0.2) And (SampleCount - 4 - rightsuppx) / SampleRate > 0.2 Then leftminstrike = SampleCount - 4
+            If ((SampleCount - 4 - leftsuppx) / SampleRate > 0.2) And (SampleCount - 4 - rightsuppx) / SampleRate > 0.2 Then leftstrikex = SampleCount - 4
         End If
 
         ' This fires when the previous two-sample change on vforce4 fell by more than 10 and the
@@ -840,7 +831,7 @@ Module PacerFunctions
         (vforce4(SampleCount - 1) - vforce4(SampleCount - 3) < -10) And (vforcemax3 > vforcemax2) Then
             'the time interval between impacts must be greater than 500 ms
             If ((SampleCount - rightvforcemaxx) / SampleRate) > 0.5 Then
-                rightmaxstrike = SampleCount - 1
+                righttoeoffx = SampleCount - 1
             End If
         End If
         ' Mirror of the test above on vforce1, with vforcemax2 above vforcemax3.
@@ -848,47 +839,47 @@ Module PacerFunctions
         (vforce1(SampleCount - 1) - vforce1(SampleCount - 3) < -10) And (vforcemax2 > vforcemax3) Then
             'the time interval between impacts must be greater than 500 ms
             If ((SampleCount - leftvforcemaxx) / SampleRate) > 0.5 Then
-                rightminstrike = SampleCount - 1
+                lefttoeoffx = SampleCount - 1
             End If
         End If
 
         ' Each event index is used once: copying it into the matching suppx or vforcemaxx marker
         ' stops later calls from counting it again. Every counted step is also appended to the
         ' label and placed on the clipboard.
-        If leftmaxstrike > rightsuppx Then
+        If rightstrikex > rightsuppx Then
             rightsupport = True
             rightsteps = rightsteps + 1
-            rightsuppx = leftmaxstrike
-            RealTimeGait.LabelValues.Text = RealTimeGait.LabelValues.Text & Format(leftmaxstrike / SampleRate, "0.000") & vbNewLine
+            rightsuppx = rightstrikex
+            RealTimeGait.LabelValues.Text = RealTimeGait.LabelValues.Text & Format(rightstrikex / SampleRate, "0.000") & vbNewLine
             Clipboard.SetText(RealTimeGait.LabelValues.Text)
             ' Clearing these peaks makes the vforcemax2 and vforcemax3 comparison start over for
             ' each step.
             vforcemax3 = 0
             vforcemax2 = 0
         End If
-        If leftminstrike > leftsuppx Then
+        If leftstrikex > leftsuppx Then
             leftsupport = True
             leftsteps = leftsteps + 1
-            leftsuppx = leftminstrike
-            RealTimeGait.LabelValues.Text = RealTimeGait.LabelValues.Text & Format(leftminstrike / SampleRate, "0.000") & vbNewLine
+            leftsuppx = leftstrikex
+            RealTimeGait.LabelValues.Text = RealTimeGait.LabelValues.Text & Format(leftstrikex / SampleRate, "0.000") & vbNewLine
             Clipboard.SetText(RealTimeGait.LabelValues.Text)
             vforcemax3 = 0
             vforcemax2 = 0
         End If
 
-        ' rightdistance2 and leftdistance2 are locals, so they hold a peak only in the call where
+        ' rightvforcepeak and leftvforcepeak are locals, so they hold a peak only in the call where
         ' their event fires and are 0 otherwise.
-        If (rightmaxstrike > rightvforcemaxx) Then
+        If (righttoeoffx > rightvforcemaxx) Then
             rightsupport = False
-            rightdistance2 = vforcemax
+            rightvforcepeak = vforcemax
             vforcemax = 0
-            rightvforcemaxx = rightmaxstrike
+            rightvforcemaxx = righttoeoffx
         End If
-        If (rightminstrike > leftvforcemaxx) Then
+        If (lefttoeoffx > leftvforcemaxx) Then
             leftsupport = False
-            leftdistance2 = vforcemax
+            leftvforcepeak = vforcemax
             vforcemax = 0
-            leftvforcemaxx = rightminstrike
+            leftvforcemaxx = lefttoeoffx
         End If
 
         ' doublesupx records the latest sample with both supports set; RTWalk below depends on it.
@@ -915,33 +906,33 @@ Module PacerFunctions
 
         ' The support times are locals, so they stay 0 unless the strike order gives a positive
         ' difference in this call, and the percentage below is then left unchanged.
-        If (rightmaxstrike - leftmaxstrike) > 0 Then rightsupptime = (rightmaxstrike - leftmaxstrike)
-        If (rightminstrike - leftminstrike) > 0 Then leftsupptime = (rightminstrike - leftminstrike)
+        If (righttoeoffx - rightstrikex) > 0 Then rightsupptime = (righttoeoffx - rightstrikex)
+        If (lefttoeoffx - leftstrikex) > 0 Then leftsupptime = (lefttoeoffx - leftstrikex)
 
         'Contact time percentage
         If rightsupptime <> 0 Then RTContactTimePerc = ((rightsupptime - leftsupptime) / rightsupptime) * 100
 
         'Peak Vertical Force Percentage
-        If rightdistance2 <> 0 Then RTVForcePerc = ((rightdistance2 - leftdistance2) / rightdistance2) * 100
+        If rightvforcepeak <> 0 Then RTVForcePerc = ((rightvforcepeak - leftvforcepeak) / rightvforcepeak) * 100
 
         'Stride Length
-        If leftminstrike > leftmaxstrike Then
+        If leftstrikex > rightstrikex Then
             ' Each half is kept in a Static value, so RTStrideLength averages the latest interval
             ' in each order.
-            rightdistance0 = distance(leftminstrike) - distance(leftmaxstrike)
+            righttoleftdistance = distance(leftstrikex) - distance(rightstrikex)
         End If
-        If leftmaxstrike > leftminstrike Then
-            rightdistance1 = distance(leftmaxstrike) - distance(leftminstrike)
+        If rightstrikex > leftstrikex Then
+            lefttorightdistance = distance(rightstrikex) - distance(leftstrikex)
         End If
-        RTStrideLength = (rightdistance0 + rightdistance1) / 2
+        RTStrideLength = (righttoleftdistance + lefttorightdistance) / 2
 
         'Stride Frequency
-        If leftmaxstrike > leftminstrike And leftmaxstrike <> 0 And leftminstrike <> 0 Then
-            If SampleRate <> 0 Then RTStrideFrequency = ((leftmaxstrike - leftminstrike) * 2) / SampleRate
+        If rightstrikex > leftstrikex And rightstrikex <> 0 And leftstrikex <> 0 Then
+            If SampleRate <> 0 Then RTStrideFrequency = ((rightstrikex - leftstrikex) * 2) / SampleRate
         End If
-        If SampleRate <> 0 And leftmaxstrike <> rightsuppx Then RTStrideFrequency = 1 / ((leftmaxstrike - rightsuppx) / SampleRate)
+        If SampleRate <> 0 And rightstrikex <> rightsuppx Then RTStrideFrequency = 1 / ((rightstrikex - rightsuppx) / SampleRate)
 
-        If rightdistance0 <> 0 Then RTStrideLengthPerc = ((rightdistance0 - rightdistance1) / rightdistance0) * 100
+        If righttoleftdistance <> 0 Then RTStrideLengthPerc = ((righttoleftdistance - lefttorightdistance) / righttoleftdistance) * 100
 
     End Sub
 
@@ -1093,7 +1084,6 @@ Module PacerFunctions
                                 Next j
                                 stepavgvforce(stepcount - 1) = stepavgvforce(stepcount - 1) / (i - stepstart)
                                 stepavghforce(stepcount - 1) = stepavghforce(stepcount - 1) / (i - stepstart)
-                                stepwork(stepcount - 1) = stepwork(stepcount - 1)
                                 stepavgpower(stepcount - 1) = stepavgpower(stepcount - 1) / (i - stepstart)
                             End If
                             If rightleg(stepcount) = True Then
@@ -1110,9 +1100,9 @@ Module PacerFunctions
 
         If method = 2 Then
             'collects gait data and calculates COP signal from one of the methods
-            Dim flytoflag As Boolean, flytoflag2 As Boolean
-            flytoflag = False
-            flytoflag2 = False
+            Dim toeoffflag As Boolean, footstrikeflag As Boolean
+            toeoffflag = False
+            footstrikeflag = False
 
             ' Starting 5 samples in keeps i - 1 inside the selection.
             For i = (graphstart * SampleRate) + 5 To (graphend * SampleRate) - 5 Step 1
@@ -1121,29 +1111,29 @@ Module PacerFunctions
                 If vforce(i) < vforcethreshold And vforce((i - 1)) >= vforcethreshold Then
                     If (i - stepstart) > (SampleRate * 0.1) Then
                         stepcount = stepcount + 1
-                        flytoflag = True
+                        toeoffflag = True
                         toeofftime(stepcount) = timepoint(i)
                     Else
-                        flytoflag = False
+                        toeoffflag = False
                     End If
                 Else
-                    flytoflag = False
+                    toeoffflag = False
                 End If
                 ' A foot strike is vforce rising through vforcethreshold, with the same 0.1 s
                 ' guard after the previous strike.
                 If vforce(i) >= vforcethreshold And vforce((i - 1)) < vforcethreshold Then
                     If (i - vforcezerocross) > (SampleRate * 0.1) Then
                         flightcount = flightcount + 1
-                        flytoflag2 = True
+                        footstrikeflag = True
                         footstriketime(flightcount) = timepoint(i)
                     Else
-                        flytoflag2 = False
+                        footstrikeflag = False
                     End If
                 Else
-                    flytoflag2 = False
+                    footstrikeflag = False
                 End If
 
-                If flytoflag = True Then
+                If toeoffflag = True Then
                     If stepcount >= 9999 Then Exit Sub
                     If stepcount >= 2 Then
                         ' Contact time runs from the latest foot strike to this toe-off.
@@ -1178,7 +1168,6 @@ Module PacerFunctions
                         Next j
                         stepavgvforce(stepcount) = stepavgvforce(stepcount) / (i - vforcezerocross)
                         stepavghforce(stepcount) = stepavghforce(stepcount) / (i - vforcezerocross)
-                        stepwork(stepcount) = stepwork(stepcount)
                         stepavgpower(stepcount) = stepavgpower(stepcount) / (i - vforcezerocross)
                     End If
                     If rightleg(stepcount) = True Then
@@ -1191,7 +1180,7 @@ Module PacerFunctions
 
                 ' Step length and flight time use the previous strike and the latest toe-off, so
                 ' vforcezerocross moves to this strike only afterwards.
-                If flytoflag2 = True And stepcount > 0 Then
+                If footstrikeflag = True And stepcount > 0 Then
                     steplength(stepcount) = distance(i) - distance(vforcezerocross)
                     steprate(stepcount) = 1 / (footstriketime(flightcount) - footstriketime(flightcount - 1))
                     flighttime(flightcount) = footstriketime(flightcount) - toeofftime(stepcount)
@@ -1248,7 +1237,6 @@ Module PacerFunctions
         workunits = Trim(units.Substring(0, units.IndexOf(" ")))
         units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" "))) & " "
         powerunits = Trim(units.Substring(0, units.IndexOf(" ")))
-        units = Trim(units.Substring(units.IndexOf(" "), units.Length - units.IndexOf(" ")))
     End Sub
 
     Public Sub SmoothDataSets()
@@ -1302,7 +1290,7 @@ Module PacerFunctions
     ''' Evaluates coeffs(0) + coeffs(1)x + coeffs(2)x^2 and so on. Example: {1, 2, 3} at x = 2 gives
     ''' 1 + 4 + 12 = 17. An empty list gives 0.
     ''' </summary>
-    Public Function F(coeffs As List(Of Double), x As Double) As Double
+    Public Function EvaluatePolynomial(coeffs As List(Of Double), x As Double) As Double
         Dim total As Double = 0.0
         Dim rise As Double = 1.0
         For i = 0 To coeffs.Count - 1
@@ -1318,7 +1306,7 @@ Module PacerFunctions
     Public Function ErrorSquared(points As List(Of PointF), coeffs As List(Of Double)) As Double
         Dim total As Double = 0.0
         For Each pt In points
-            Dim e As Double = pt.Y - F(coeffs, pt.X)
+            Dim e As Double = pt.Y - EvaluatePolynomial(coeffs, pt.X)
             total += e * e
         Next pt
         Return total
@@ -1407,33 +1395,33 @@ Module PacerFunctions
         Dim i As Integer
         ' Val gives 0 when the box has no leading number, so an empty scale box zeroes the data.
         Dim scalefactor As Single = Val(GraphActions.TextBoxScaleFactor.Text)
-        Dim minimum As Single = Val(GraphActions.TextBoxOffset.Text)
+        Dim offset As Single = Val(GraphActions.TextBoxOffset.Text)
         If dataset = "vforce" Then
             For i = 0 To SampleCount Step 1
                 ' The offset is added before scaling: 500 with offset 20 and scale 2 becomes 1040.
                 ' Each plate channel takes a quarter of the offset, so the four together shift by
                 ' the same amount as vforce.
-                vforce(i) = vforce(i) + minimum
+                vforce(i) = vforce(i) + offset
                 vforce(i) = vforce(i) * scalefactor
-                vforce1(i) = vforce1(i) + (minimum / 4)
+                vforce1(i) = vforce1(i) + (offset / 4)
                 vforce1(i) = vforce1(i) * scalefactor
-                vforce2(i) = vforce2(i) + (minimum / 4)
+                vforce2(i) = vforce2(i) + (offset / 4)
                 vforce2(i) = vforce2(i) * scalefactor
-                vforce3(i) = vforce3(i) + (minimum / 4)
+                vforce3(i) = vforce3(i) + (offset / 4)
                 vforce3(i) = vforce3(i) * scalefactor
-                vforce4(i) = vforce4(i) + (minimum / 4)
+                vforce4(i) = vforce4(i) + (offset / 4)
                 vforce4(i) = vforce4(i) * scalefactor
             Next i
         End If
         If dataset = "hforce" Then
             For i = 0 To SampleCount Step 1
-                hforce(i) = hforce(i) + minimum
+                hforce(i) = hforce(i) + offset
                 hforce(i) = hforce(i) * scalefactor
             Next i
         End If
         If dataset = "distance" Then
             For i = 0 To SampleCount Step 1
-                distance(i) = distance(i) + minimum
+                distance(i) = distance(i) + offset
                 distance(i) = distance(i) * scalefactor
             Next i
         End If
