@@ -34,7 +34,6 @@ Module ExcelFunctions
     Private Sub LoadListBox()
         ' Empties the squad list box and refreshes it with the contents of the squad spreadsheet
         Dim count As Integer
-        Dim line As String
         MainForm.ListBoxSquad.Items.Clear()
         NumAthletes = CountAthletesInSquad()
         For count = 1 To NumAthletes
@@ -52,8 +51,7 @@ Module ExcelFunctions
             End If
             ' With PlayerID "P1", names "A" and "B" and mass 72.5, the row reads "P1 - A B -
             ' 72.5", because Str$ puts a leading space before non-negative numbers.
-            line = Athlete(count).PlayerID + " - " + Athlete(count).Firstname + " " + Athlete(count).Surname + " - " + Str$(Athlete(count).Bodymass)
-            MainForm.ListBoxSquad.Items.Add(line)
+            MainForm.ListBoxSquad.Items.Add(Athlete(count).PlayerID + " - " + Athlete(count).Firstname + " " + Athlete(count).Surname + " - " + Str$(Athlete(count).Bodymass))
         Next count
     End Sub
     Public Sub EditSquadFile()
@@ -61,12 +59,10 @@ Module ExcelFunctions
         ' program, and the second re-reads it into the list. Any change to this caption text
         ' breaks the toggle.
         If MainForm.ButtonEditSquadFile.Text = "Edit Squad File" Then
-            Dim sdcommand As String
             If InStr(SquadFileName, "\") = 0 Then
                 SquadFileName = ProgramDataDirectory + "\" + SquadFileName
             End If
-            sdcommand = SquadFileName
-            MainForm.OpenOnDesktop(sdcommand)
+            MainForm.OpenOnDesktop(SquadFileName)
             MainForm.ButtonEditSquadFile.Text = "Refresh Squad List"
         Else
             If OpenExcelSquadFile() Then
@@ -214,11 +210,9 @@ dberror:
         Athlete(count).PlayerID = xlSquadSheet.Cells(count + 1, 1).value
         Athlete(count).Firstname = xlSquadSheet.Cells(count + 1, 2).value
         Athlete(count).Surname = xlSquadSheet.Cells(count + 1, 3).value
-        Dim Tempstore As Object
-        Tempstore = xlSquadSheet.Cells(count + 1, 4).value
         ' Val gives 0 for blank or non-numeric text and keeps a leading number, so "72.5kg" gives
         ' 72.5.
-        Athlete(count).Bodymass = Val(Tempstore)
+        Athlete(count).Bodymass = Val(xlSquadSheet.Cells(count + 1, 4).value)
     End Sub
     Public Sub CloseExcelSquadFile()
         xlSquad.Quit()
@@ -229,12 +223,12 @@ dberror:
         ' Any failure, for example Excel not installed, returns "".
         On Error Resume Next ' Defer error trapping.
 
-        Dim x As Object ' Dimension variable.
+        Dim excelapp As Object ' Dimension variable.
         ReportExcelVersion = ""
-        x = CreateObject("Excel.Application") ' Create an Excel object.
+        excelapp = CreateObject("Excel.Application") ' Create an Excel object.
 
-        ReportExcelVersion = x.version ' add .version to read excel version instead of entire object
-        x.Quit()
-        x = Nothing ' Release the object.
+        ReportExcelVersion = excelapp.version ' add .version to read excel version instead of entire object
+        excelapp.Quit()
+        excelapp = Nothing ' Release the object.
     End Function
 End Module

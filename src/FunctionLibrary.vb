@@ -16,7 +16,6 @@ Module FunctionLibrary
             MsgBox("Problem opening file to save status")
         End Try
 
-        Exit Sub
     End Sub
 
     Function FileNameOnly(ByVal fname As String) As String
@@ -96,11 +95,11 @@ Module FunctionLibrary
 
     Sub CheckForUpdate()
         ' Set the URLs for the program versions and the program files.
-        Dim version_url As String = "http://your.domain.com/Program.zip"
-        Dim file_url As String = "http://your.domain.com/Program_version.html"
+        Dim file_url As String = "http://your.domain.com/Program.zip"
+        Dim version_url As String = "http://your.domain.com/Program_version.html"
 
         ' Create the WebRequest.
-        Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(file_url.ToString)
+        Dim request As System.Net.HttpWebRequest = System.Net.WebRequest.Create(version_url)
 
         ' Get the response.
         Dim response As System.Net.HttpWebResponse = request.GetResponse

@@ -40,7 +40,7 @@ Public Class GraphActions
 
                 ' The time column is the sample index divided by SampleRate. For example, index
                 ' 1503 at 1000 samples per second is written as "1.503".
-                TextString = TextString & Format(CDbl(i / SampleRate), "0.000") + TabString
+                TextString = TextString & Format(i / SampleRate, "0.000") + TabString
 
                 If MainForm.CheckBoxPlotDistance.Checked Then TextString = TextString & Format(distance(i), "0.000") + TabString
                 If MainForm.CheckBoxPlotVelocity.Checked Then TextString = TextString & Format(velocity(i), "0.000") + TabString
@@ -83,7 +83,7 @@ Public Class GraphActions
 
             For i = CInt(MainForm.TChartStride.Axes.Bottom.Minimum * SampleRate) To CInt(MainForm.TChartStride.Axes.Bottom.Maximum * SampleRate)
 
-                TextString = TextString & Format(CDbl(i / SampleRate), "0.000") + TabString
+                TextString = TextString & Format(i / SampleRate, "0.000") + TabString
 
                 If MainForm.CheckBoxLeftVForce.Checked Then TextString = TextString & Format(leftvforce(i), "0.000") + TabString
                 If MainForm.CheckBoxRightVForce.Checked Then TextString = TextString & Format(rightvforce(i), "0.000") + TabString
