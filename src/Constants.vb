@@ -64,10 +64,10 @@ Module Constants
     Public Const TxD As Boolean = True
 
     'USB Read Period - Used to set a timer in the USB Interface Class
-    Public Const DefatltUSBReadPeriod As Integer = 30 'Original was 50
+    Public Const DefaultUSBReadPeriod As Integer = 30 'Original was 50
 
     'Disconnect wait time
-    Public Const DisonnectWaitPeriod As Integer = 510
+    Public Const DisconnectWaitPeriod As Integer = 510
 
     'Refresh Period - Used to set a timer in the performanceTest form
     Public Const RefreshPeriod As Integer = 120
@@ -103,7 +103,7 @@ Module Constants
     Public Const DELAY30 As Integer = 1
     ''' <summary>
     ''' Each DELAYnn count is the matching DELAYnnMS value divided by 30, for example 210 / 30 = 7
-    ''' and 600 / 30 = 20. They are fixed numbers, so changing DefatltUSBReadPeriod does not rescale
+    ''' and 600 / 30 = 20. They are fixed numbers, so changing DefaultUSBReadPeriod does not rescale
     ''' them.
     ''' </summary>
     Public Const DELAY60 As Integer = 2

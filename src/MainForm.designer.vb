@@ -2367,7 +2367,7 @@ Partial Class MainForm
         '
         'USB_Read_Period
         '
-        Me.USB_Read_Period.Interval = DefatltUSBReadPeriod
+        Me.USB_Read_Period.Interval = DefaultUSBReadPeriod
         '
         'USBConnectionTimer
         '

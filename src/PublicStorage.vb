@@ -83,7 +83,7 @@ Module PublicStorage
     Public LastHeartRateStatus As Integer
     Public LastTachoStatus As Long
     Public ReadUpdate As Integer
-    Public RestartCounter As Integer = 12
+    Public RestartCounter As Integer = RESTART
     Public PassSum As Integer
     Public SampleRate As Integer
     Public SavedCh1 As UInt32
@@ -208,7 +208,7 @@ Module PublicStorage
     Public XPV6BuzzerSwitchLevel As Byte = 0
     Public BUZZERAVAILABLE As Integer
     Public XPV6BuzzerEnableOnSwitch As Byte = 1
-    Public XPV6ADChannelFlags As Integer = 15
+    Public XPV6ADChannelFlags As Integer = XPDefaultChannels
     Public XPV6SampleRate As Integer = 0
     ' The interface passwords come from the application settings (My Project/Settings.settings),
     ' which the program's .config file can set without a new build.
@@ -237,7 +237,7 @@ Module PublicStorage
     Public DataReading As Boolean
     Public DeviceFound As Boolean
     Public DisplayOptionCodes As Boolean = True
-    Public DisonnectWaitCounter As Integer
+    Public DisconnectWaitCounter As Integer
     Public DtoaFlag As Boolean
     Public EEDisp As String
     Public ErasedFlag As Boolean
