@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 6: opening trial files, the unit factors, the Options cutoffs, the pacer made from a
+''' Opening trial files, the unit factors, the Options cutoffs, the pacer made from a
 ''' program and PlotSeries, through the started program.
 ''' </summary>
 Public Class GraphUnitsTests
