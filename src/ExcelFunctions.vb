@@ -14,7 +14,7 @@ Module ExcelFunctions
             If OpenExcelSquadFile() Then
 
             ' Determine filename without worrying about a path
-            If InStr(SquadFileName, "\") = 0 Then
+            If InStr(SquadFileName, "\") = 0 And InStr(SquadFileName, "/") = 0 Then
                 SquadFileName = ProgramDataDirectory + "\" + SquadFileName
             End If
 
@@ -59,7 +59,7 @@ Module ExcelFunctions
         ' program, and the second re-reads it into the list. Any change to this caption text
         ' breaks the toggle.
         If MainForm.ButtonEditSquadFile.Text = "Edit Squad File" Then
-            If InStr(SquadFileName, "\") = 0 Then
+            If InStr(SquadFileName, "\") = 0 And InStr(SquadFileName, "/") = 0 Then
                 SquadFileName = ProgramDataDirectory + "\" + SquadFileName
             End If
             MainForm.OpenOnDesktop(SquadFileName)
@@ -178,7 +178,7 @@ Module ExcelFunctions
         On Error GoTo dberror
         xlSquad = CreateObject("Excel.Application")
         ' make sure the path name is included which is vital for the next step and also to SaveAs later
-        If InStr(SquadFileName, "\") = 0 Then SquadFileName = ProgramDataDirectory + "\" + SquadFileName
+        If InStr(SquadFileName, "\") = 0 And InStr(SquadFileName, "/") = 0 Then SquadFileName = ProgramDataDirectory + "\" + SquadFileName
         xlSquadWbook = xlSquad.Workbooks.Open(SquadFileName)
         xlSquad.Visible = False
         ' Only the first worksheet of the first open workbook is read.

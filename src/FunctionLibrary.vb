@@ -19,6 +19,8 @@ Module FunctionLibrary
     End Sub
 
     Function FileNameOnly(ByVal fname As String) As String
+        ' A slash, as in the paths Mono's file dialogs give, serves as a backslash.
+        fname = Replace(fname, "/", "\")
         Do
             ' Each pass drops everything up to and including the first backslash: "C:\a\b.txt"
             ' becomes "a\b.txt", then "b.txt". A name with no backslash is returned unchanged.
@@ -31,8 +33,8 @@ Module FunctionLibrary
         Dim i As Integer
         Do
             i = i + 1
-        Loop While InStr(i, fname, "\") <> 0
-        ' The loop stops with i one past the last backslash, so i - 2 drops that backslash:
+        Loop While InStr(i, fname, "\") <> 0 Or InStr(i, fname, "/") <> 0
+        ' The loop stops with i one past the last backslash or slash, so i - 2 drops it:
         ' "C:\a\b.txt" stops at i = 6 and gives "C:\a".
         PathOnly = VB.Left(fname, i - 2)
     End Function

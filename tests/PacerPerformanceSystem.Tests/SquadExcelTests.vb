@@ -108,6 +108,26 @@ Public Class SquadExcelTests
     End Sub
 
     <Fact>
+    Public Sub ASquadFileThatHasMovedIsFoundByBrowsingAndFoundAgainAtTheNextRefresh()
+        OnUI(Sub()
+                 Dim main = StartProgram()
+                 SquadFileName = Path.Combine(PublicDocs, "Moved", "Squad.xlsx")
+                 main.OpenFileDialogSquad.FileName = MakeSquadFile()
+                 main.TabControl.SelectedTab = main.TabPageSquad
+                 main.ButtonEditSquadFile.Text = "Refresh Squad List"
+                 main.ButtonEditSquadFile.PerformClick()
+                 Assert.Equal(2, main.ListBoxSquad.Items.Count)
+                 Assert.Equal(PublicDocs, ProgramDataDirectory)
+                 ' Edit then Refresh opens it where it was found, with no second browse.
+                 Messages.Clear()
+                 main.ButtonEditSquadFile.PerformClick()
+                 main.ButtonEditSquadFile.PerformClick()
+                 Assert.Empty(Messages)
+                 Assert.Equal(2, main.ListBoxSquad.Items.Count)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ASquadFileThatCannotBeOpenedIsReported()
         OnUI(Sub()
                  Dim main = StartProgram()
